@@ -1,0 +1,206 @@
+Imports System.Threading
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Net
+Partial Public Class Konfiguracja
+    Inherits System.Windows.Forms.Form
+
+    Private Sub X_Kasowanie_Zdarzen_RAM()
+
+        ' Any runtime error makes execution continue at the next statement, so a failed parse,
+        ' send or socket call does not leave the retry loop.
+        On Error Resume Next
+        Dim X As Integer
+        ' Reset on every call; it becomes "tak" only when all five attempts fail.
+        Blad_Odczytu_Danych = "nie"
+        Dim WysyUDP() As Byte
+        ' Five attempts in all: the X = 0 test runs before the decrement, so X goes 4, 3, 2, 1, 0.
+        X = "4"
+        ' The maximum is 4 because the bar advances once per failed attempt before the last.
+        Tasma.Maximum = 4
+        Tasma.Value = "0"
+        Do
+
+            ' Cleared each attempt so a reply parsed on an earlier attempt is not reused.
+            Od1 = 0
+            Od2 = 0
+            Od3 = 0
+            Od4 = 0
+            Od5 = 0
+            Od6 = 0
+            Od7 = 0
+            Od8 = 0
+            Od9 = 0
+            Od10 = 0
+            Od11 = 0
+            Od12 = 0
+            Od13 = 0
+            Od14 = 0
+            Od15 = 0
+            Od16 = 0
+            Od17 = 0
+            Od18 = 0
+            Od1A = ""
+            Od2A = ""
+            Od3A = ""
+            Od4A = ""
+            Od5A = ""
+            Od6A = ""
+            Od7A = ""
+            Od8A = ""
+            Od9A = ""
+            Od10A = ""
+            Od11A = ""
+            Od12A = ""
+            Od13A = ""
+            Od14A = ""
+            Od15A = ""
+            Od16A = ""
+            Od17A = ""
+            Od18A = ""
+            Przyszlo_LAN = ""
+
+            Dim RClient As IPEndPoint
+            Dim Odbiermirs As Thread
+            Dim Zdarzenie1, Zdarzenie2, Zdarzenie3, Zdarzenie4, Zdarzenie5, Zdarzenie6, Zdarzenie7, Zdarzenie8, Zdarzenie9 As String
+            Dim JakieZdarzenie1, JakieZdarzenie2, MIN1, MIN2, SEK1, SEK2, DZIEN1, DZIEN2, RODAJ1, ADDR1, RODAJ2, RODAJ3, ADDR2, ADDR3 As String
+            Dim RozkodowaneDane, CRC_HH, CRC_LL As String
+
+            ' The request is 25 bytes: EB BB 54, the value of Ktora, 19 zero bytes, then two CRC
+            ' bytes.
+            Zdarzenie1 = "EB"
+            Zdarzenie2 = "BB"
+            Zdarzenie3 = "54"
+            Zdarzenie4 = Dec_Hex(Ktora)
+            Zdarzenie5 = "00"
+            Zdarzenie6 = "00"
+            Zdarzenie7 = "00"
+            Zdarzenie8 = "00"
+            Zdarzenie9 = "00"
+            JakieZdarzenie1 = "00"
+            JakieZdarzenie2 = "00"
+            MIN1 = "00"
+            MIN2 = "00"
+            SEK1 = "00"
+            SEK2 = "00"
+            DZIEN1 = "00"
+            DZIEN2 = "00"
+            RODAJ1 = "00"
+            ADDR1 = "00"
+            RODAJ2 = "00"
+            ADDR2 = "00"
+            RODAJ3 = "00"
+            ADDR3 = "00"
+            CRC_HH = "00"
+            CRC_LL = "00"
+            ' The CRC bytes are "00" here, so the checksum covers the frame with a zeroed CRC
+            ' field. The call below works on LiczbaCCITTdoPoliczenia, which must be set first, and
+            ' CRC_H and CRC_L are read after it.
+            LiczbaCCITTdoPoliczenia = Zdarzenie1 & Zdarzenie2 & Zdarzenie3 & Zdarzenie4 & Zdarzenie5 & Zdarzenie6 & Zdarzenie7 & Zdarzenie8 & Zdarzenie9 & JakieZdarzenie1 & JakieZdarzenie2 & MIN1 & MIN2 & SEK1 & SEK2 & DZIEN1 & DZIEN2 & RODAJ1 & ADDR1 & RODAJ2 & ADDR2 & RODAJ3 & ADDR3 & CRC_HH & CRC_LL 'obliczamy CRC
+            Call LICZENIE_CCITT_ZALVANIX()
+            CRC_HH = Dec_Hex(CRC_H)
+            CRC_LL = Dec_Hex(CRC_L)
+            Me.Refresh()
+            ' The 25 hex pairs become 25 characters, then bytes via Encoding.Default before
+            ' sending.
+            RozkodowaneDane = (Chr(Hex_Dec(Zdarzenie1)) & Chr(Hex_Dec(Zdarzenie2)) & Chr(Hex_Dec(Zdarzenie3)) & Chr(Hex_Dec(Zdarzenie4)) & Chr(Hex_Dec(Zdarzenie5)) & Chr(Hex_Dec(Zdarzenie6)) & Chr(Hex_Dec(Zdarzenie7)) & Chr(Hex_Dec(Zdarzenie8)) & Chr(Hex_Dec(Zdarzenie9)) & Chr(Hex_Dec(JakieZdarzenie1)) & Chr(Hex_Dec(JakieZdarzenie2)) & Chr(Hex_Dec(MIN1)) & Chr(Hex_Dec(MIN2)) & Chr(Hex_Dec(SEK1)) & Chr(Hex_Dec(SEK2)) & Chr(Hex_Dec(DZIEN1)) & Chr(Hex_Dec(DZIEN2)) & Chr(Hex_Dec(RODAJ1)) & Chr(Hex_Dec(ADDR1)) & Chr(Hex_Dec(RODAJ2)) & Chr(Hex_Dec(ADDR2)) & Chr(Hex_Dec(RODAJ3)) & Chr(Hex_Dec(ADDR3)) & Chr(Hex_Dec(CRC_HH)) & Chr(Hex_Dec(CRC_LL)))
+            RClient = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
+            ' The receiver starts before the send so an early reply is not missed.
+            Odbiermirs = New Thread(AddressOf Receivedata)
+            Odbiermirs.IsBackground = True
+            Odbiermirs.Start()
+            WysyUDP = System.Text.Encoding.Default.GetBytes(RozkodowaneDane)
+            Client.Send(WysyUDP, WysyUDP.Length, RClient)
+            Przyszlo_LAN = ""
+            ' Timer is in seconds, and storing it in an Integer rounds it, so the wait lasts
+            ' roughly 1.5 to 2.5 seconds.
+            CzasStart = DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer
+                ' Keeps the form painting and handling input while the reply is polled.
+                System.Windows.Forms.Application.DoEvents()
+                ' Parsing starts only once more than 24 characters, one full frame, have arrived.
+                If Len(Przyszlo_LAN) > 24 Then
+                    ' Asc reads only the first character, so this checks that the reply starts
+                    ' with byte EB.
+                    If Hex(Asc(Mid(Przyszlo_LAN, 1, 2))) = "EB" Then
+                        Od1A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1)))
+                        Od2A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1)))
+                        Od3A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1)))
+                        Od4A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1)))
+                        Od5A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1)))
+                        Od6A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1)))
+                        Od7A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1)))
+                        Od8A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1)))
+                        Od9A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1)))
+                        Od10A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1)))
+                        Od11A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1)))
+                        Od12A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1)))
+                        Od13A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1)))
+                        Od14A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1)))
+                        Od15A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1)))
+                        Od16A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1)))
+                        Od17A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1)))
+                        Od18A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1)))
+                        Od19A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1)))
+                        Od20A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1)))
+                        Od21A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1)))
+                        Od22A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1)))
+                        Od23A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1)))
+                        Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
+                        Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
+
+                        Od1 = Hex_Dec(Od1A)
+
+                        Od2 = Hex_Dec(Od2A)
+                        Od3 = Hex_Dec(Od3A)
+                        Od4 = Hex_Dec(Od4A)
+                        Od5 = Hex_Dec(Od5A)
+                        Od6 = Hex_Dec(Od6A)
+                        Od7 = Hex_Dec(Od7A)
+                        Od8 = Hex_Dec(Od8A)
+                        Od9 = Hex_Dec(Od9A)
+                        Od10 = Hex_Dec(Od10A)
+                        Od11 = Hex_Dec(Od11A)
+                        Od12 = Hex_Dec(Od12A)
+                        Od13 = Hex_Dec(Od13A)
+                        Od14 = Hex_Dec(Od14A)
+                        Od15 = Hex_Dec(Od15A)
+                        Od16 = Hex_Dec(Od16A)
+                        Od17 = Hex_Dec(Od17A)
+                        Od18 = Hex_Dec(Od18A)
+                        Od19 = Hex_Dec(Od19A)
+                        Od20 = Hex_Dec(Od20A)
+                        Od21 = Hex_Dec(Od21A)
+                        Od22 = Hex_Dec(Od22A)
+                        Od23 = Hex_Dec(Od23A)
+                        Od24 = Hex_Dec(Od24A)
+                        Od25 = Hex_Dec(Od25A)
+
+                        ' The received CRC is replaced by "0000" so the checksum is taken the same
+                        ' way as for the request.
+                        LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"                   'obliczamy CRC
+                        Call LICZENIE_CCITT_ZALVANIX()
+                        Exit While
+                    End If
+
+                End If
+            End While
+            Client.Close()
+
+            ' The client is rebound to local port 1007 after every attempt, including the last.
+            Client = New UdpClient(1007)
+            ' Both sides come from Dec_Hex, so the text comparison matches byte for byte.
+            If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then Exit Do
+            If X = 0 Then Blad_Odczytu_Danych = "tak" : Exit Do
+            X = X - 1
+            ' Example: after the second failure X is 2, so the bar shows 4 - 2 = 2.
+            Tasma.Value = Tasma.Maximum - X
+            Sleep(500)
+
+        Loop
+        ' The bar is reset whether the command succeeded or failed.
+        Tasma.Value = 0
+
+    End Sub
+
+End Class

@@ -1,0 +1,181 @@
+Partial Class Konfiguracja
+    Inherits System.Windows.Forms.Form
+
+    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+
+    Private Sub Sprawdz_parametry_uzytkownika_X()
+        On Error Resume Next
+        ' Any runtime error jumps to the next statement, so failures only show up as a checksum
+        ' mismatch and a retry.
+        Blad_Odczytu_Danych = "nie"
+        Dim Ile_Razy_Powtorzyc_Odczyt As Integer
+        Dim dane As Byte()
+        ' Four retries after the first attempt, so the device is asked at most five times before
+        ' the read error flag is set.
+        Ile_Razy_Powtorzyc_Odczyt = CInt("4")
+        Tasma.Maximum = 4
+        Tasma.Value = CInt("0")
+' Each retry restarts here, so the request and its checksum are rebuilt every time.
+moz:
+        Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
+        Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
+        Przyszlo_LAN = ""
+        ' The request is 25 bytes. It starts with the EB BB 53 header, then the user index, then
+        ' zero padding.
+        Dim S1 As String = "EB"
+        Dim S2 As String = "BB"
+        Dim S3 As String = "53"
+        Dim S4 As String = Dec_Hex(Ktora)
+        Dim S5 As String = "00"
+        Dim S6 As String = "00"
+        Dim S7 As String = "00"
+        Dim S8 As String = "00"
+        Dim S9 As String = "00"
+        Dim S10 As String = "00"
+        Dim S11 As String = "00"
+        Dim S12 As String = "00"
+        Dim S13 As String = "00"
+        Dim S14 As String = "00"
+        Dim S15 As String = "00"
+        Dim S16 As String = "00"
+        Dim S17 As String = "00"
+        Dim S18 As String = "00"
+        Dim S19 As String = "00"
+        Dim S20 As String = "00"
+        Dim S21 As String = "00"
+        Dim S22 As String = "00"
+        Dim S23 As String = "00"
+        Dim S24 As String = "00"
+        Dim S25 As String = "00"
+        ' The checksum routine reads this field and writes CRC_H and CRC_L, so this field must be
+        ' set before every call.
+        LiczbaCCITTdoPoliczenia = S1 & S2 & S3 & S4 & S5 & S6 & S7 & S8 & S9 & S10 & S11 & S12 & S13 & S14 & S15 & S16 & S17 & S18 & S19 & S20 & S21 & S22 & S23 & S24 & S25
+        LICZENIE_CCITT_ZALVANIX()
+        ' The checksum is computed with its own two bytes as 00 and only then written into them.
+        ' The reply is checked the same way.
+        S24 = Dec_Hex(CRC_H)
+        S25 = Dec_Hex(CRC_L)
+        Refresh()
+        Dim BK As String = Chr(Hex_Dec(S1)) & Chr(Hex_Dec(S2)) & Chr(Hex_Dec(S3)) & Chr(Hex_Dec(S4)) & Chr(Hex_Dec(S5)) & Chr(Hex_Dec(S6)) & Chr(Hex_Dec(S7)) & Chr(Hex_Dec(S8)) & Chr(Hex_Dec(S9)) & Chr(Hex_Dec(S10)) & Chr(Hex_Dec(S11)) & Chr(Hex_Dec(S12)) & Chr(Hex_Dec(S13)) & Chr(Hex_Dec(S14)) & Chr(Hex_Dec(S15)) & Chr(Hex_Dec(S16)) & Chr(Hex_Dec(S17)) & Chr(Hex_Dec(S18)) & Chr(Hex_Dec(S19)) & Chr(Hex_Dec(S20)) & Chr(Hex_Dec(S21)) & Chr(Hex_Dec(S22)) & Chr(Hex_Dec(S23)) & Chr(Hex_Dec(S24)) & Chr(Hex_Dec(S25))
+        Dim EP As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
+        Dim tread As System.Threading.Thread
+        tread = New System.Threading.Thread(AddressOf Receivedata)
+        ' Starting the receiver before sending leaves no window in which a quick reply could go
+        ' unheard.
+        tread.IsBackground = True
+        tread.Start()
+        ' Bytes 80 to FF round-trip only because Chr and Encoding.Default both use the current
+        ' ANSI code page.
+        dane = System.Text.Encoding.Default.GetBytes(BK)
+        Client.Send(dane, dane.Length, EP)
+        Przyszlo_LAN = ""
+        ' Timer is a Double but CzasStart is an Integer, so the start time is rounded. For
+        ' example, 100.3 gives 100 and a wait of about 1.7 s, while 100.7 gives 101 and a wait of
+        ' about 2.3 s.
+        CzasStart = Timer
+        Do While CzasStart + 2 > Timer
+            ' This loop runs on the UI thread, so DoEvents keeps the form alive and lets the
+            ' progress bar repaint.
+            Application.DoEvents()
+            ' A reply counts only when it is at least 25 characters long and starts with EB AB CD.
+            If Len(Przyszlo_LAN) > 24 Then
+                If Hex(Asc(Mid$(Przyszlo_LAN, 1, 1))) = "EB" And Hex(Asc(Mid$(Przyszlo_LAN, 2, 1))) = "AB" And Hex(Asc(Mid$(Przyszlo_LAN, 3, 1))) = "CD" Then
+                    Od1A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 1, 1)))
+                    Od2A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 2, 1)))
+                    Od3A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 3, 1)))
+                    Od4A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 4, 1)))
+                    Od5A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 5, 1)))
+                    Od6A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 6, 1)))
+                    Od7A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 7, 1)))
+                    Od8A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 8, 1)))
+                    Od9A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 9, 1)))
+                    Od10A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 10, 1)))
+                    Od11A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 11, 1)))
+                    Od12A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 12, 1)))
+                    Od13A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 13, 1)))
+                    Od14A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 14, 1)))
+                    Od15A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 15, 1)))
+                    Od16A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 16, 1)))
+                    Od17A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 17, 1)))
+                    Od18A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 18, 1)))
+                    Od19A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 19, 1)))
+                    Od20A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 20, 1)))
+                    Od21A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 21, 1)))
+                    Od22A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 22, 1)))
+                    Od23A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 23, 1)))
+                    Od24A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 24, 1)))
+                    Od25A = Dec_Hex(Asc(Mid$(Przyszlo_LAN, 25, 1)))
+                    Od1 = Hex_Dec(Od1A)
+                    Od2 = Hex_Dec(Od2A)
+                    Od3 = Hex_Dec(Od3A)
+                    Od4 = Hex_Dec(Od4A)
+                    Od5 = Hex_Dec(Od5A)
+                    Od6 = Hex_Dec(Od6A)
+                    Od7 = Hex_Dec(Od7A)
+                    Od8 = Hex_Dec(Od8A)
+                    Od9 = Hex_Dec(Od9A)
+                    Od10 = Hex_Dec(Od10A)
+                    Od11 = Hex_Dec(Od11A)
+                    Od12 = Hex_Dec(Od12A)
+                    Od13 = Hex_Dec(Od13A)
+                    Od14 = Hex_Dec(Od14A)
+                    Od15 = Hex_Dec(Od15A)
+                    Od16 = Hex_Dec(Od16A)
+                    Od17 = Hex_Dec(Od17A)
+                    Od18 = Hex_Dec(Od18A)
+                    Od19 = Hex_Dec(Od19A)
+                    Od20 = Hex_Dec(Od20A)
+                    Od21 = Hex_Dec(Od21A)
+                    Od22 = Hex_Dec(Od22A)
+                    Od23 = Hex_Dec(Od23A)
+                    Od24 = Hex_Dec(Od24A)
+                    Od25 = Hex_Dec(Od25A)
+                    ' The reply's checksum is computed over bytes 1 to 23, with bytes 24 and 25
+                    ' taken as 0000. This matches how the request checksum was built.
+                    LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
+                    LICZENIE_CCITT_ZALVANIX()
+                    Exit Do
+                End If
+            End If
+        Loop
+        Client.Close()
+        ' The socket is replaced after every attempt, so the next send uses a fresh one bound to
+        ' local port 1007.
+        Client = New System.Net.Sockets.UdpClient(1007)
+        If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
+            ' The twenty parameters are reply bytes 4 to 23, kept as hex strings.
+            Par1 = Od4A
+            Par2 = Od5A
+            Par3 = Od6A
+            Par4 = Od7A
+            Par5 = Od8A
+            Par6 = Od9A
+            Par7 = Od10A
+            Par8 = Od11A
+            Par9 = Od12A
+            Par10 = Od13A
+            Par11 = Od14A
+            Par12 = Od15A
+            Par13 = Od16A
+            Par14 = Od17A
+            Par15 = Od18A
+            Par16 = Od19A
+            Par17 = Od20A
+            Par18 = Od21A
+            Par19 = Od22A
+            Par20 = Od23A
+        Else
+            If Ile_Razy_Powtorzyc_Odczyt = 0 Then
+                Blad_Odczytu_Danych = "tak"
+            Else
+                Ile_Razy_Powtorzyc_Odczyt = Ile_Razy_Powtorzyc_Odczyt - 1
+                ' Each failed attempt moves the bar one step, from 1 up to 4 on the last retry.
+                Tasma.Value = Tasma.Maximum - Ile_Razy_Powtorzyc_Odczyt
+                Sleep(500)
+                GoTo moz
+            End If
+        End If
+        Tasma.Value = 0
+    End Sub
+
+End Class

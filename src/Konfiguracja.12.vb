@@ -1,0 +1,226 @@
+Imports ADODB
+Imports System.Drawing.Printing
+Imports System.Text
+Partial Public Class Konfiguracja
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Sends the 25-byte frame EB BB 52, Par1..Par20 and a two-byte CRC to AdresBR on UDP port
+    ''' 1007, then waits for a 25-byte reply whose last two bytes match a CRC computed over its
+    ''' first 23. A mismatch or no reply leads to a retry; after five failed attempts
+    ''' Blad_Odczytu_Danych becomes "tak".
+    ''' </summary>
+    Private Sub Wpisz_parametry_uzytkownika_X()
+        Dim RozkazDoNadania_Tablica() As Byte
+        Dim SleepLicznik As Integer
+        ' Any runtime error skips to the next line, so a bad AdresBR or a failed Send shows up
+        ' only as a missing reply and a retry.
+        On Error Resume Next
+        Blad_Odczytu_Danych = "nie"
+        ' Counts 4 down to 0, which gives one attempt plus four retries, each retry after a 500 ms
+        ' pause.
+        SleepLicznik = "4"
+        Tasma.Maximum = SleepLicznik
+        Tasma.Value = "0"
+' Each retry jumps back here and rebuilds and resends the whole frame.
+Sleep_Ponownie:
+        Od1 = 0
+        Od2 = 0
+        Od3 = 0
+        Od4 = 0
+        Od5 = 0
+        Od6 = 0
+        Od7 = 0
+        Od8 = 0
+        Od9 = 0
+        Od10 = 0
+        Od11 = 0
+        Od12 = 0
+        Od13 = 0
+        Od14 = 0
+        Od15 = 0
+        Od16 = 0
+        Od17 = 0
+        Od18 = 0
+        Od1A = ""
+        Od2A = ""
+        Od3A = ""
+        Od4A = ""
+        Od5A = ""
+        Od6A = ""
+        Od7A = ""
+        Od8A = ""
+        Od9A = ""
+        Od10A = ""
+        Od11A = ""
+        Od12A = ""
+        Od13A = ""
+        Od14A = ""
+        Od15A = ""
+        Od16A = ""
+        Od17A = ""
+        Od18A = ""
+        Przyszlo_LAN = ""
+        Dim RozkazDoNadania As String
+        Dim Odbior As Threading.Thread
+        Dim Komp As System.Net.IPEndPoint
+        Dim P_BB_Adres As String = "EB"
+        Dim P_BB_P1 As String = "BB"
+        Dim P_BB_P2 As String = "52"
+        Dim P_BB_P3A As String
+        Dim P_BB_P4A As String
+        Dim P_BB_P5A As String
+        Dim P_BB_P6A As String
+        Dim P_BB_P7 As String
+        Dim P_BB_P8 As String
+        Dim P_BB_P9 As String
+        Dim P_BB_P10A As String
+        Dim P_BB_P11A As String
+        Dim P_BB_P12A As String
+        Dim P_BB_P13A As String
+        Dim P_BB_P14A As String
+        Dim P_BB_P15A As String
+        Dim P_BB_P16A As String
+        Dim P_BB_P17A As String
+        Dim P_BB_P18A As String
+        Dim P_BB_P19A As String
+        Dim P_BB_P20 As String
+        Dim P_BB_P21 As String
+        Dim P_BB_P22 As String
+        Dim P_BB_P23 As String
+        Dim P_BB_P24 As String
+        P_BB_P3A = Par1
+        P_BB_P4A = Par2
+        P_BB_P5A = Par3
+        P_BB_P6A = Par4
+        P_BB_P7 = Par5
+        P_BB_P8 = Par6
+        P_BB_P9 = Par7
+        P_BB_P10A = Par8
+        P_BB_P11A = Par9
+        P_BB_P12A = Par10
+        P_BB_P13A = Par11
+        P_BB_P14A = Par12
+        P_BB_P15A = Par13
+        P_BB_P16A = Par14
+        P_BB_P17A = Par15
+        P_BB_P18A = Par16
+        P_BB_P19A = Par17
+        P_BB_P20 = Par18
+        P_BB_P21 = Par19
+        P_BB_P22 = Par20
+        ' The CRC is computed with both CRC bytes set to 00. The reply check below appends "0000"
+        ' for the same reason.
+        P_BB_P23 = "00"
+        P_BB_P24 = "00"
+        ' Each field must be the hex text of exactly one byte, because the CRC is computed over
+        ' this concatenated text.
+        LiczbaCCITTdoPoliczenia = P_BB_Adres & P_BB_P1 & P_BB_P2 & P_BB_P3A & P_BB_P4A & P_BB_P5A & P_BB_P6A & P_BB_P7 & P_BB_P8 & P_BB_P9 & P_BB_P10A & P_BB_P11A & P_BB_P12A & P_BB_P13A & P_BB_P14A & P_BB_P15A & P_BB_P16A & P_BB_P17A & P_BB_P18A & P_BB_P19A & P_BB_P20 & P_BB_P21 & P_BB_P22 & P_BB_P23 & P_BB_P24
+        Call LICZENIE_CCITT_ELARM()
+        P_BB_P23 = Dec_Hex(CRC_H)
+        P_BB_P24 = Dec_Hex(CRC_L)
+        Me.Refresh()
+        ' Values above 127 pass through the ANSI code page twice, once in Chr and once in
+        ' Encoding.Default. The byte sent equals the field value only if both steps use the same
+        ' code page.
+        RozkazDoNadania = Chr(Hex_Dec(P_BB_Adres)) & Chr(Hex_Dec(P_BB_P1)) & Chr(Hex_Dec(P_BB_P2)) & Chr(Hex_Dec(P_BB_P3A)) & Chr(Hex_Dec(P_BB_P4A)) & Chr(Hex_Dec(P_BB_P5A)) & Chr(Hex_Dec(P_BB_P6A)) & Chr(Hex_Dec(P_BB_P7)) & Chr(Hex_Dec(P_BB_P8)) & Chr(Hex_Dec(P_BB_P9)) & Chr(Hex_Dec(P_BB_P10A)) & Chr(Hex_Dec(P_BB_P11A)) & Chr(Hex_Dec(P_BB_P12A)) & Chr(Hex_Dec(P_BB_P13A)) & Chr(Hex_Dec(P_BB_P14A)) & Chr(Hex_Dec(P_BB_P15A)) & Chr(Hex_Dec(P_BB_P16A)) & Chr(Hex_Dec(P_BB_P17A)) & Chr(Hex_Dec(P_BB_P18A)) & Chr(Hex_Dec(P_BB_P19A)) & Chr(Hex_Dec(P_BB_P20)) & Chr(Hex_Dec(P_BB_P21)) & Chr(Hex_Dec(P_BB_P22)) & Chr(Hex_Dec(P_BB_P23)) & Chr(Hex_Dec(P_BB_P24))
+        Komp = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
+        ' The receiver thread starts before Send so that an early reply is not missed.
+        ' IsBackground keeps it from holding the process open.
+        Odbior = New Threading.Thread(AddressOf Receivedata)
+        Odbior.IsBackground = True
+        Odbior.Start()
+        RozkazDoNadania_Tablica = System.Text.Encoding.Default.GetBytes(RozkazDoNadania)
+        Client.Send(RozkazDoNadania_Tablica, RozkazDoNadania_Tablica.Length, Komp)
+        Przyszlo_LAN = ""
+        ' Timer gives seconds since midnight as a Single. Storing it in an Integer rounds it, so
+        ' the wait lasts between about 1.5 and 2.5 seconds.
+        CzasStart = Microsoft.VisualBasic.DateAndTime.Timer()
+        Do While CzasStart + 2 > Microsoft.VisualBasic.DateAndTime.Timer()
+            ' Keeps the form and the progress bar responsive while Przyszlo_LAN is filled.
+            System.Windows.Forms.Application.DoEvents()
+            ' Greater than 24 means all 25 reply bytes have arrived.
+            If Len(Przyszlo_LAN) > 24 Then
+                ' Asc reads only the first of the two characters, so this tests that reply byte 1
+                ' is EB.
+                If Hex(Asc(Mid(Przyszlo_LAN, 1, 2))) = "EB" Then
+                    Od1A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1)))
+                    Od2A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1)))
+                    Od3A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1)))
+                    Od4A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1)))
+                    Od5A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1)))
+                    Od6A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1)))
+                    Od7A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1)))
+                    Od8A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1)))
+                    Od9A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1)))
+                    Od10A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1)))
+                    Od11A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1)))
+                    Od12A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1)))
+                    Od13A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1)))
+                    Od14A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1)))
+                    Od15A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1)))
+                    Od16A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1)))
+                    Od17A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1)))
+                    Od18A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1)))
+                    Od19A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1)))
+                    Od20A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1)))
+                    Od21A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1)))
+                    Od22A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1)))
+                    Od23A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1)))
+                    Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
+                    Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
+
+                    Od1 = Hex_Dec(Od1A)
+                    Od2 = Hex_Dec(Od2A)
+                    Od3 = Hex_Dec(Od3A)
+                    Od4 = Hex_Dec(Od4A)
+                    Od5 = Hex_Dec(Od5A)
+                    Od6 = Hex_Dec(Od6A)
+                    Od7 = Hex_Dec(Od7A)
+                    Od8 = Hex_Dec(Od8A)
+                    Od9 = Hex_Dec(Od9A)
+                    Od10 = Hex_Dec(Od10A)
+                    Od11 = Hex_Dec(Od11A)
+                    Od12 = Hex_Dec(Od12A)
+                    Od13 = Hex_Dec(Od13A)
+                    Od14 = Hex_Dec(Od14A)
+                    Od15 = Hex_Dec(Od15A)
+                    Od16 = Hex_Dec(Od16A)
+                    Od17 = Hex_Dec(Od17A)
+                    Od18 = Hex_Dec(Od18A)
+                    Od19 = Hex_Dec(Od19A)
+                    Od20 = Hex_Dec(Od20A)
+                    Od21 = Hex_Dec(Od21A)
+                    Od22 = Hex_Dec(Od22A)
+                    Od23 = Hex_Dec(Od23A)
+                    Od24 = Hex_Dec(Od24A)
+                    Od25 = Hex_Dec(Od25A)
+
+                    ' The CRC covers reply bytes 1 to 23. Bytes 24 and 25 are compared against it
+                    ' after the loop.
+                    LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
+                    Call LICZENIE_CCITT_ELARM()
+                    Exit Do
+                End If
+            End If
+        Loop
+        Client.Close()
+        ' The next attempt sends through a new socket bound to local port 1007.
+        Client = New System.Net.Sockets.UdpClient(1007)
+        ' A match means success, so the empty branch falls through to the progress reset.
+        If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
+        Else
+            If SleepLicznik = "0" Then
+                Blad_Odczytu_Danych = "tak"
+            Else
+                SleepLicznik = SleepLicznik - 1
+                ' Example: the first failure leaves SleepLicznik at 3, so the bar shows 1 of 4.
+                Tasma.Value = Tasma.Maximum - SleepLicznik
+                Call Sleep(500)
+                GoTo Sleep_Ponownie
+            End If
+        End If
+        ' The bar is reset after both success and final failure.
+        Tasma.Value = "0"
+    End Sub
+End Class
