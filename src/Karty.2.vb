@@ -55,7 +55,7 @@ Partial Public Class Karty
         If Len(Rok) < 4 Then Rok = "20" & Rok
         Miesiac = Month(Today())
         If Len(Miesiac) < 2 Then Miesiac = "0" & Miesiac
-        Dzien = Day(Today())
+        Dzien = DateAndTime.Day(Today())
         If Len(Dzien) < 2 Then Dzien = "0" & Dzien
         ' This is in yyyymmdd order, e.g. month 3 and day 5 give "03" and "05" after the year, so
         ' text order matches date order.

@@ -129,8 +129,8 @@ nastepne:       '------------------------------Polecenia dla Ethenetu
         TsendBytes = System.Text.Encoding.Default.GetBytes(aaa)
         Client.Send(TsendBytes, TsendBytes.Length, remoteep)
         ' Waits about two seconds. DoEvents keeps the form responsive while the reply is polled.
-        CzasStart = Timer
-        Do While (CzasStart + 2) > Timer
+        CzasStart = DateAndTime.Timer
+        Do While (CzasStart + 2) > DateAndTime.Timer
             Application.DoEvents()
             ' A reply needs at least 25 characters and must start with EB to be decoded.
             If Len(Przyszlo_LAN) > 24 Then

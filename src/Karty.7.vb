@@ -190,7 +190,7 @@ Partial Public Class Karty
     ''' Treats LiczbaCCITTdoPoliczenia as hex text, two characters per byte, and leaves the 16-bit
     ''' result split into CRC_H (high byte) and CRC_L (low byte).
     ''' </summary>
-    Private Sub LICZENIE_CCITT_ELARM()
+    Private Sub LICZENIE_CCITT_ZALVANIX()
         On Error Resume Next
 
         ' Both bytes start at 255, so the register begins at FFFF.

@@ -1,7 +1,6 @@
 Partial Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Sprawdz_parametry_uzytkownika_X()
         On Error Resume Next
@@ -72,8 +71,8 @@ moz:
         ' Timer is a Double but CzasStart is an Integer, so the start time is rounded. For
         ' example, 100.3 gives 100 and a wait of about 1.7 s, while 100.7 gives 101 and a wait of
         ' about 2.3 s.
-        CzasStart = Timer
-        Do While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             ' This loop runs on the UI thread, so DoEvents keeps the form alive and lets the
             ' progress bar repaint.
             Application.DoEvents()

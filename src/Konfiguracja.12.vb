@@ -116,7 +116,7 @@ Sleep_Ponownie:
         ' Each field must be the hex text of exactly one byte, because the CRC is computed over
         ' this concatenated text.
         LiczbaCCITTdoPoliczenia = P_BB_Adres & P_BB_P1 & P_BB_P2 & P_BB_P3A & P_BB_P4A & P_BB_P5A & P_BB_P6A & P_BB_P7 & P_BB_P8 & P_BB_P9 & P_BB_P10A & P_BB_P11A & P_BB_P12A & P_BB_P13A & P_BB_P14A & P_BB_P15A & P_BB_P16A & P_BB_P17A & P_BB_P18A & P_BB_P19A & P_BB_P20 & P_BB_P21 & P_BB_P22 & P_BB_P23 & P_BB_P24
-        Call LICZENIE_CCITT_ELARM()
+        Call LICZENIE_CCITT_ZALVANIX()
         P_BB_P23 = Dec_Hex(CRC_H)
         P_BB_P24 = Dec_Hex(CRC_L)
         Me.Refresh()
@@ -199,7 +199,7 @@ Sleep_Ponownie:
                     ' The CRC covers reply bytes 1 to 23. Bytes 24 and 25 are compared against it
                     ' after the loop.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    Call LICZENIE_CCITT_ELARM()
+                    Call LICZENIE_CCITT_ZALVANIX()
                     Exit Do
                 End If
             End If

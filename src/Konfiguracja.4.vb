@@ -161,9 +161,9 @@ Partial Public Class Konfiguracja
             Client.Send(sendbytes, sendbytes.Length, RemoteIpEndPoint)
             ' Timer counts seconds, so the reply is awaited for up to 2 seconds; DoEvents keeps
             ' the form responsive while Przyszlo_LAN is polled.
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             Dim Czy_ok_polecenie_adres As String = ""
-            While CzasStart + 2 > Timer
+            While CzasStart + 2 > DateAndTime.Timer
                 System.Windows.Forms.Application.DoEvents()
                 If Len(Przyszlo_LAN) > 24 Then
                     ' A reply starting with byte EB is read as 25 single bytes; any other reply of

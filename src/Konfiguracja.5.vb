@@ -131,7 +131,7 @@ Partial Public Class Konfiguracja
 			LiczbaCCITTdoPoliczenia = Wys1 & Wys2 & Wys3 & Wys4 & Wys5 & Wys6 & Wys7 & Wys8 & Wys9 & Wys10 & Wys11 & Wys12 & Wys13 & _
 				Wys14 & Wys15 & Wys16 & Wys17 & Wys18 & Wys19 & Wys20 & Wys21 & Wys22 & Wys23 & Wys24 & Wys25
 			
-			LICZENIE_CCITT_ELARM()
+			LICZENIE_CCITT_ZALVANIX()
 			
 			Wys24 = Dec_Hex(CRC_H)
 			Wys25 = Dec_Hex(CRC_L)
@@ -161,10 +161,10 @@ Partial Public Class Konfiguracja
 			Sendbytes = System.Text.Encoding.Default.GetBytes(WyslanyTekst)
 			Client.Send(Sendbytes, Sendbytes.Length, NewTarget)
 			'ADAPTER W LAN ODPOWIADA ZAZWYCZAJ ZATEM NIE TRZEBA ABY DOSTALY SIĘ DANE DO ADAPTERA
-			CzasStart = Timer
+			CzasStart = DateAndTime.Timer
 			' Timer counts seconds, so each attempt waits about 2 seconds. DoEvents keeps the form
 			' responsive while the listener fills Przyszlo_LAN.
-			Do While (CzasStart + 2) > Timer
+			Do While (CzasStart + 2) > DateAndTime.Timer
 				System.Windows.Forms.Application.DoEvents()
 				' At least 25 characters are needed before any field can be read.
 				If Len(Przyszlo_LAN) > 24 Then
@@ -226,7 +226,7 @@ Partial Public Class Konfiguracja
 						' the value expected for the reply.
 						LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
 						
-						LICZENIE_CCITT_ELARM()
+						LICZENIE_CCITT_ZALVANIX()
 						
 						Exit Do
 					End If

@@ -144,7 +144,7 @@ Partial Public Class Konfiguracja
 
         ' This call overwrites CRC_H and CRC_L, so M and N must already hold the first CRC from
         ' LICZENIE_CCITT by this point.
-        LICZENIE_CCITT_ELARM()
+        LICZENIE_CCITT_ZALVANIX()
 
         ' The two zero bytes are now replaced by the CRC just computed, giving the 25-byte frame.
         T = Dec_Hex(CRC_H)
@@ -236,7 +236,7 @@ Partial Public Class Konfiguracja
                     ' As on the send side, the CRC is checked over bytes 1–23 with the last two
                     ' bytes taken as zero.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    LICZENIE_CCITT_ELARM()
+                    LICZENIE_CCITT_ZALVANIX()
                     Exit While
                 Else
                     ' This matches a reply where each byte arrives as two characters holding one

@@ -7,7 +7,6 @@ Imports System.Threading
 Partial Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Polls the device up to five times: one first try plus four retries counted down in File.
@@ -68,8 +67,8 @@ Partial Class Konfiguracja
             Client.Send(sendbuf, sendbuf.Length, ip)
             Przyszlo_LAN = ""
             ' Timer counts seconds since midnight, so this waits about two seconds for a reply.
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 ' Keeps the window responsive while the receiver thread fills Przyszlo_LAN.
                 Application.DoEvents()
                 ' A full reply is 25 bytes; shorter data keeps waiting.

@@ -6,7 +6,6 @@ Imports System.Text
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends the card-erase frame and waits for a reply whose last two bytes match its own CRC. Up
@@ -115,10 +114,10 @@ Partial Public Class Konfiguracja
             Dane = Encoding.Default.GetBytes(Ramka)
             Zmienne_publiczne.Client.Send(Dane, Dane.Length, Odbiorca)
             Przyszlo_LAN = ""
-            CzasStart = CInt(Timer)
+            CzasStart = CInt(DateAndTime.Timer)
             ' CInt(Timer) rounds seconds-since-midnight, so the wait lasts roughly 1.5 to 2.5
             ' seconds; DoEvents keeps the form painting meanwhile.
-            While CzasStart + 2 > Timer
+            While CzasStart + 2 > DateAndTime.Timer
                 Application.DoEvents()
                 ' Mid reads up to position 25, so at least 25 characters must have arrived.
                 If Len(Przyszlo_LAN) > 24 Then

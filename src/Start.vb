@@ -73,7 +73,8 @@ Public Class Start
         Dim Pole_ADO As ADODB.Connection
 
         Nazwa_serwera = My.Computer.Name
-        FolderPlikow = "C:\Zalvanix"
+        ' "\.\" nic nie zmienia w ścieżce; pod Mono z MONO_IOMAP=all sprawia, że także sprawdzanie i usuwanie plików zamienia "\" na "/"
+        FolderPlikow = "C:\.\Zalvanix"
         string_bazy = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & FolderPlikow & "\zalvanix.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
         '===================================================================================
         '        'sprawdz czy folder aktualny ma w sobie pliki wz.xls i wz.mdb

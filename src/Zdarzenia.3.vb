@@ -154,5 +154,4 @@ CZ1:        If Od1A = "EB" Then
         Me.Refresh()
     End Sub
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Int32)
 End Class

@@ -87,7 +87,7 @@ next_rekord:
             ' The checksum covers all 25 request bytes with the last two still "00". Only then are
             ' they replaced by CRC_H and CRC_L. The reply is checked the same way below.
             LiczbaCCITTdoPoliczenia = EBch & BBch & Komendach & Ktorach & Adres_HHIch & Adres_HIch & Adres_LOch & Godziny & Minuty & Hz & Hz1 & Hz2 & Hz3 & Hz4 & Hz5 & Hz6 & Hz7 & Hz8 & Hz9 & Hz10 & Hz11 & Hz12 & Hz13 & Hz14 & Hz15
-            LICZENIE_CCITT_ELARM()
+            LICZENIE_CCITT_ZALVANIX()
 
             Hz14 = Dec_Hex(CRC_H)
             Hz15 = Dec_Hex(CRC_L)
@@ -115,11 +115,11 @@ next_rekord:
 
             ' Cleared again just before waiting, so only data arriving after this send is parsed.
             Przyszlo_LAN = ""
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
 
             ' Waits at most 2 seconds. DoEvents keeps the form responsive while the reply comes
             ' in.
-            Do While CzasStart + 2 > Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 System.Windows.Forms.Application.DoEvents()
 
                 If Len(Przyszlo_LAN) > 24 Then
@@ -185,7 +185,7 @@ next_rekord:
                         ' Mirrors the request rule: bytes 1 to 23 plus two zero bytes. The result
                         ' must equal reply bytes 24 and 25.
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                        LICZENIE_CCITT_ELARM()
+                        LICZENIE_CCITT_ZALVANIX()
                         Exit Do
 
                     End If

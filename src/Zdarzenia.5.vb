@@ -5,7 +5,6 @@ Imports System.Threading
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Ustaw_Czas_LAN_X()
         On Error Resume Next
@@ -117,7 +116,7 @@ Partial Public Class Zdarzenia
             Dzien_ty_Tygodnia & Dzien & Miesiac & Rok & scc & scce & sccee & scceee & scceeee & scceeeee & scceeeeee & _
             scceeeeeee & uC & uCe & uCee & uCeee & uCeeee & uCeeeee
 
-            LICZENIE_CCITT_ELARM()
+            LICZENIE_CCITT_ZALVANIX()
 
             ' These must be filled only after the checksum is computed, because they were zero in
             ' the checksummed string.
@@ -150,8 +149,8 @@ Partial Public Class Zdarzenia
 
 
             ' Timer counts seconds, and CInt rounds it, so the wait lasts about 1.5 to 2.5 s.
-            CzasStart = CInt(Timer)
-            Do Until CzasStart + 2 <= Timer
+            CzasStart = CInt(DateAndTime.Timer)
+            Do Until CzasStart + 2 <= DateAndTime.Timer
                 Application.DoEvents()
 
                 ' A whole reply is 25 bytes, and nothing is parsed before then.
@@ -232,7 +231,7 @@ Partial Public Class Zdarzenia
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & _
                                     Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
 
-                        LICZENIE_CCITT_ELARM()
+                        LICZENIE_CCITT_ZALVANIX()
                         Exit Do
 
                     End If

@@ -1,7 +1,6 @@
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends the query to AdresBR on port 1007 and waits for a 25-byte reply whose last two bytes
@@ -103,7 +102,7 @@ Partial Public Class Zdarzenia
             LiczbaCCITTdoPoliczenia = EB & BB & D2 & D3 & D4 & D5 & D6 & D7 & D8 & D9 & D10 & D11 & D12 & D13 & D14 & D15 & D16 & D17 & D18 & D19 & D20 & D21 & D22 & CRC_H_txt & CRC_L_txt
             ' LiczbaCCITTdoPoliczenia must be set before this call, and CRC_H and CRC_L are read
             ' after it.
-            LICZENIE_CCITT_ELARM()
+            LICZENIE_CCITT_ZALVANIX()
 
             CRC_H_txt = Dec_Hex(CRC_H)
             CRC_L_txt = Dec_Hex(CRC_L)
@@ -127,8 +126,8 @@ Partial Public Class Zdarzenia
 
             ' CzasStart is an Integer, so the start time is rounded to a whole second and the wait
             ' lasts roughly 1.5 to 2.5 seconds.
-            CzasStart = Timer
-            Do While (CzasStart + 2 > Timer)  ' Timer = liczba sekund, które upłynęły od północy
+            CzasStart = DateAndTime.Timer
+            Do While (CzasStart + 2 > DateAndTime.Timer)  ' Timer = liczba sekund, które upłynęły od północy
                 ' This loop runs on the form's thread, and DoEvents keeps the form and the
                 ' progress bar responsive during the wait.
                 Application.DoEvents()
@@ -192,7 +191,7 @@ Partial Public Class Zdarzenia
                         ' Bytes 24 and 25 are replaced by "0000" as in the query, so CRC_H and
                         ' CRC_L now hold the expected value of those two bytes.
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                        LICZENIE_CCITT_ELARM()
+                        LICZENIE_CCITT_ZALVANIX()
 
                         Exit Do
 
