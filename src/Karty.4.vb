@@ -61,7 +61,9 @@ Partial Public Class Karty
                     MsgBox("Dopuszczalne znaki 0,1,2,3,4,5,6,7,8,9,A,B,C,D,E,F", MsgBoxStyle.Critical, "Zalvanix")
                     Exit Sub
                 End If
+                zmianna = Karta
             Next IA
+            edycjaKarta.Text = Karta
         Else
             If Len(zmianna) = 14 Then
                 For IA = 1 To 14
@@ -111,7 +113,9 @@ Partial Public Class Karty
                         MsgBox("Dopuszczalne znaki 0,1,2,3,4,5,6,7,8,9,A,B,C,D,E,F", MsgBoxStyle.Critical, "Zalvanix")
                         Exit Sub
                     End If
+                    zmianna = Karta
                 Next IA
+                edycjaKarta.Text = Karta
             Else
                 edycjaKarta.Text = "FFFFFFFF"
                 edycjaKarta.Refresh()
