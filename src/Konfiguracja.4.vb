@@ -149,9 +149,9 @@ Partial Public Class Konfiguracja
             Dim RemoteIpEndPoint As System.Net.IPEndPoint
             ' The frame is 18 characters: S1 to S15, the sum S16, then CRC_H and CRC_L.
             Dim Jaki_polecenie_adres As String = Chr(S1) & Chr(S2) & Chr(S3) & Chr(S4) & Chr(S5) & Chr(S6) & Chr(S7) & Chr(S8) & Chr(S9) & Chr(S10) & Chr(S11) & Chr(S12) & Chr(S13) & Chr(S14) & Chr(S15) & Chr(S16) & Chr(CRC_H) & Chr(CRC_L)
-            ' The command always goes to this fixed address and port, not to KodIP; the new
-            ' address travels only inside the frame as S10 to S13.
-            RemoteIpEndPoint = New System.Net.IPEndPoint(IPAddress.Parse("192.168.0.100"), 1007)
+            ' The command goes to the controller's PROG address from the settings (192.168.0.100
+            ' by default), not to KodIP; the new address travels only inside the frame as S10 to S13.
+            RemoteIpEndPoint = New System.Net.IPEndPoint(IPAddress.Parse(GetSetting("Zalvanix", "Properties", "AdresPROG", "192.168.0.100")), 1007)
             ' The receive thread is started before Send so a quick reply is not missed; as a
             ' background thread it does not keep the application alive.
             Receivedatathread = New System.Threading.Thread(AddressOf Receivedata)

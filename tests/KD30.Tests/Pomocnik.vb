@@ -85,6 +85,18 @@ Module Pomocnik
         Next
     End Sub
 
+    ' Zastępstwo sterownika KD-4 z stubs/ na adresie pętli zwrotnej
+    Public Function Uruchom_sterownik(Optional ByVal Adres As String = "127.0.0.2") As Process
+        Uruchom_sterownik = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Folder_programu, "KD4.exe") & """ " & Adres) With {
+            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+        Uruchom_sterownik.StandardOutput.ReadLine()
+    End Function
+
+    Public Function Przyloz_karte(ByVal Sterownik As Process, ByVal Karta As String, ByVal Przejscie As Integer) As String
+        Sterownik.StandardInput.WriteLine("karta " & Karta & " " & Przejscie)
+        Return Sterownik.StandardOutput.ReadLine()
+    End Function
+
     Public Function Zapytanie(ByVal Sql As String, ParamArray Wartosci() As Object) As List(Of Object())
         Zapytanie = New List(Of Object())
         Using Baza As New SqliteConnection("Data Source=C:/Zalvanix/zalvanix.mdb")
