@@ -243,7 +243,7 @@ Public Class Archiwum
                 Nr_karty = "otwarte przyciskiem - wejście"
                 Programista = ""
             End If
-            TabelaRaport.Rows.Add(Licznik, Nr_karty, Data, Czas, Linia, GS)
+            TabelaRaport.Rows.Add(Licznik, Nr_karty, Data, Czas, Linia, GS, Programista)
             Licznik = Licznik + 1
             rst.MoveNext()
         End While
@@ -438,15 +438,16 @@ Public Class Archiwum
             End If
             Data = Ktora.Year & Mid(Ktora.Month + 100, 2, 2) & Mid(Ktora.Day + 100, 2, 2)
             Ktora_Data = Ktora.Year & "-" & Mid(Ktora.Month + 100, 2, 2) & "-" & Mid(Ktora.Day + 100, 2, 2)
-            ' This is an exact match on the card number, unlike the prefix match in the search.
-            ' ORDER BY Lp makes the first and last rows the day's earliest and latest by Lp.
-            zapytanie = "SELECT * FROM raport WHERE [NrKarty] ='" & Replace(txtNumerKarty.Text, "'", "''") & "' AND [Data] ='" & Data & "' ORDER BY Lp"
+            ' A prefix match on the card number, as in the search, so an eight-character card also
+            ' finds the fourteen-character form stored from the controller. ORDER BY Lp makes the
+            ' first and last rows the day's earliest and latest by Lp.
+            zapytanie = "SELECT * FROM raport WHERE [NrKarty] LIKE '" & Replace(txtNumerKarty.Text, "'", "''") & "%' AND [Data] ='" & Data & "' ORDER BY Lp"
             '*********************************************************************************************
             Rs.Open(zapytanie, cnn2, 3, 3)
             ' The static cursor (type 3) is what makes RecordCount a real count here; ADO may
-            ' report -1 for other cursor types. The first row by Lp is written as the entry only
-            ' when the day has at least two events.
-            If Rs.RecordCount > 1 Then
+            ' report -1 for other cursor types. The first row by Lp is written as the entry
+            ' whenever the day has an event.
+            If Rs.RecordCount > 0 Then
                 Rs2.AddNew()
                 Rs2.Fields(0).Value = Ktora_Data
                 Rs2.Fields(1).Value = Dzien_Tygodnia
@@ -458,11 +459,10 @@ Public Class Archiwum
                 Rs2.Fields(1).Value = Dzien_Tygodnia
                 Rs2.Update()
             End If
-            ' The exit is the last row by Lp, written onto the row just added, and only when the
-            ' day has three or more events. Example: events at 0712, 1230 and 1545 give entry
-            ' 07:12 and exit 15:45. Two events give an entry only, and one event gives a row with
-            ' just the date and day.
-            If Rs.RecordCount > 2 Then
+            ' The exit is the last row by Lp, written onto the row just added, when the day has
+            ' two or more events. Example: events at 0712, 1230 and 1545 give entry 07:12 and
+            ' exit 15:45. One event gives an entry only.
+            If Rs.RecordCount > 1 Then
                 Rs.MoveLast()
                 Rs2.Fields(3).Value = Mid(Rs.Fields("Godzina").Value, 1, 2) & ":" & Mid(Rs.Fields("Godzina").Value, 3, 2)
                 Rs2.Update()

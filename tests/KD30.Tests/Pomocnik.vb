@@ -11,6 +11,8 @@ Module Pomocnik
     Public Przycisk As Integer = 0
     Public Zamykane_okna As New List(Of String)
     Public Otwarte_okna As New List(Of String)
+    ' Nazwa pliku wpisywana w oknie zapisu pliku
+    Public Plik_do_zapisu As String
     Private WithEvents Zegar As Timer
 
     Public ReadOnly Property Folder_programu As String
@@ -78,6 +80,10 @@ Module Pomocnik
                     Where(Function(p) p.FieldType Is GetType(String)).Select(Function(p) CStr(p.GetValue(Okno)))))
                 Dim Przyciski = Okno.Controls.OfType(Of Button).OrderBy(Function(b) b.Left).ToList()
                 Przyciski(Math.Min(Przycisk, Przyciski.Count - 1)).PerformClick()
+            ElseIf Okno.GetType().Name = "DialogForm" Then
+                Dim Dialog = Pole(Okno, "owner")
+                Pole(Dialog, "fileNameComboBox").Text = Plik_do_zapisu
+                Pole(Dialog, "openSaveButton").PerformClick()
             ElseIf Zamykane_okna.Contains(Okno.GetType().Name) Then
                 Otwarte_okna.Add(Okno.GetType().Name)
                 Okno.Close()
@@ -95,6 +101,14 @@ Module Pomocnik
     Public Function Przyloz_karte(ByVal Sterownik As Process, ByVal Karta As String, ByVal Przejscie As Integer) As String
         Sterownik.StandardInput.WriteLine("karta " & Karta & " " & Przejscie)
         Return Sterownik.StandardOutput.ReadLine()
+    End Function
+
+    Private Function Pole(ByVal Obiekt As Object, ByVal Nazwa As String) As Object
+        Dim Typ = Obiekt.GetType()
+        Do Until Typ.GetField(Nazwa, BindingFlags.NonPublic Or BindingFlags.Instance) IsNot Nothing
+            Typ = Typ.BaseType
+        Loop
+        Return Typ.GetField(Nazwa, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Obiekt)
     End Function
 
     Public Function Zapytanie(ByVal Sql As String, ParamArray Wartosci() As Object) As List(Of Object())
