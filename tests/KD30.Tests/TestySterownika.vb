@@ -114,22 +114,33 @@ Public Class TestySterownika
     End Sub
 
     <Test>
-    Public Sub Zegar_i_kasowanie_pamieci_w_sterowniku()
+    Public Sub Ustawienie_zegara_w_zdarzeniach()
         Konfiguracja_po_kliknieciu().Close()
-        Przyloz_karte(Sterownik, "0A1B2C3D", 0)
         Dim Okno = Otworz(Of KD30.Zdarzenia)()
         Klik(Okno.Parametr, 0)
         Okno.Parametr.Rows(0).Cells("Godzina").Value = ""
         Okno.Klawisz_Ustaw_czas.PerformClick()
         Assert.That(Okno.Parametr.Rows(0).Cells("Godzina").Value, Iz.EqualTo(Now.ToString("HH:mm")).Or.EqualTo(Now.AddMinutes(-1).ToString("HH:mm")))
         Okno.Close()
+    End Sub
 
+    <Test>
+    Public Sub Kasowanie_pamieci_zdarzen_i_kart()
         Dim Konfiguracja = Konfiguracja_po_kliknieciu()
+        Dim Karty = Otworz(Of KD30.Karty)()
+        Klik(Karty.TabelaZa, 0)
+        Klik(Karty.Parametr, 0)
+        Karty.Pom_0.Checked = True
+        Karty.Klawisz_Wpisz_karte.PerformClick()
+        Karty.Close()
+        Assert.That(Przyloz_karte(Sterownik, "0A1B2C3D", 0), Iz.EqualTo("przejście"))
         Konfiguracja.KD4_kasowanie_zdarzen.PerformClick()
+        Konfiguracja.KD4_kasowanie_kart.PerformClick()
         Konfiguracja.Close()
-        Okno = Otworz(Of KD30.Zdarzenia)()
+        Assert.That(Przyloz_karte(Sterownik, "0A1B2C3D", 0), Iz.EqualTo("odmowa"))
+        Dim Okno = Otworz(Of KD30.Zdarzenia)()
         Klik(Okno.Parametr, 0)
-        Assert.That(Okno.Parametr.Rows(0).Cells("Zdarzen").Value, Iz.EqualTo(0))
+        Assert.That(Okno.Parametr.Rows(0).Cells("Zdarzen").Value, Iz.EqualTo(1))
         Okno.Close()
     End Sub
 
