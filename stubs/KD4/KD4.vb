@@ -27,6 +27,8 @@ Module KD4
             End If
             Linia = Console.ReadLine()
         Loop
+        ' bez wejścia (np. uruchomiony w tle) sterownik działa dalej, aż zostanie zatrzymany
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
     End Sub
 
     Private Sub Otworz(ByVal Adres As IPAddress)
