@@ -22,6 +22,14 @@ Public Class TestySterownika
         Return Okno
     End Function
 
+    ' Karty z wybraną osobą i linią sterownika, typ E6 ustalony wcześniej w Konfiguracji
+    Private Function Karty_osoby_na_linii() As KD30.Karty
+        Dim Okno = Otworz(Of KD30.Karty)()
+        Klik(Okno.TabelaZa, 0)
+        Klik(Okno.Parametr, 0)
+        Return Okno
+    End Function
+
     <Test>
     Public Sub Klikniecie_linii_testuje_sterownik_i_czyta_parametry()
         Dim Okno = Konfiguracja_po_kliknieciu()
@@ -70,14 +78,15 @@ Public Class TestySterownika
     <Test>
     Public Sub Karta_wpisana_sprawdzona_przylozona_i_zablokowana()
         Konfiguracja_po_kliknieciu().Close()
-        Dim Okno = Otworz(Of KD30.Karty)()
-        Klik(Okno.TabelaZa, 0)
-        Klik(Okno.Parametr, 0)
+        Dim Okno = Karty_osoby_na_linii()
         Assert.That(Okno.Pom_0.Text, Iz.EqualTo("Wejście"))
         Okno.Pom_0.Checked = True
         Okno.Klawisz_Wpisz_karte.PerformClick()
         Assert.That(Komunikaty.Last(), Does.Contain("Polecenie wykonane"))
         Assert.That(Zapytanie("SELECT L0 FROM zaloga").Single()(0), Iz.EqualTo("7F002401"))
+        Okno.Pom_0.Checked = False
+        Klik(Okno.Parametr, 0)
+        Assert.That({Okno.Pom_0.Checked, Okno.Pom_1.Checked}, Iz.EqualTo({True, False}))
         Okno.Klawisz_Sprawdz_karte.PerformClick()
         Assert.That(Komunikaty.Last(), Does.Contain("0A1B2C3D").And.Contains("Wejście - tak").And.Contains("Magazyn - nie"))
         Assert.That(Przyloz_karte(Sterownik, "0A1B2C3D", 0), Iz.EqualTo("przejście"))
@@ -91,9 +100,7 @@ Public Class TestySterownika
     <Test>
     Public Sub Odczyt_zdarzen_do_raportu_i_kasowanie_w_sterowniku()
         Konfiguracja_po_kliknieciu().Close()
-        Dim Karty = Otworz(Of KD30.Karty)()
-        Klik(Karty.TabelaZa, 0)
-        Klik(Karty.Parametr, 0)
+        Dim Karty = Karty_osoby_na_linii()
         Karty.Pom_1.Checked = True
         Karty.Klawisz_Wpisz_karte.PerformClick()
         Karty.Close()
@@ -127,9 +134,7 @@ Public Class TestySterownika
     <Test>
     Public Sub Kasowanie_pamieci_zdarzen_i_kart()
         Dim Konfiguracja = Konfiguracja_po_kliknieciu()
-        Dim Karty = Otworz(Of KD30.Karty)()
-        Klik(Karty.TabelaZa, 0)
-        Klik(Karty.Parametr, 0)
+        Dim Karty = Karty_osoby_na_linii()
         Karty.Pom_0.Checked = True
         Karty.Klawisz_Wpisz_karte.PerformClick()
         Karty.Close()
