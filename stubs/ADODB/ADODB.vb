@@ -125,7 +125,7 @@ Public Class Recordset
             For r = 1 To Arkusz.LastRowNum
                 Dim Wiersz(Kolumny.Count - 1) As Object
                 For i = 0 To Kolumny.Count - 1
-                    Dim Komorka = If(Arkusz.GetRow(r), Arkusz.CreateRow(r)).GetCell(i)
+                    Dim Komorka = If(Arkusz.GetRow(r) Is Nothing, Nothing, Arkusz.GetRow(r).GetCell(i))
                     Wiersz(i) = If(Komorka Is Nothing, DBNull.Value, CObj(Komorka.ToString()))
                 Next
                 Wiersze.Add(Wiersz) : Klucze.Add(r)
