@@ -55,7 +55,7 @@ Module Pomocnik
     Public Function Otworz(Of T As {Form, New})() As T
         Dim Okno As New T
         Okno.Show()
-        Czekaj(Function() True, 0.5)
+        Czekaj(Function() False, 0.5)
         Return Okno
     End Function
 
@@ -64,7 +64,7 @@ Module Pomocnik
         Do
             Application.DoEvents()
             Threading.Thread.Sleep(20)
-        Loop Until (Warunek() AndAlso Sekundy >= 1) OrElse DateTime.Now > Koniec
+        Loop Until Warunek() OrElse DateTime.Now > Koniec
     End Sub
 
     ' Kliknięcie wiersza tabeli
