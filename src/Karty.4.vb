@@ -136,7 +136,7 @@ Partial Public Class Karty
             Nr_karty_REC.Open(tekst, polacz_REC, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
             If Nr_karty_REC.RecordCount > 0 Then
                 'jest następna wartość
-                If Nr_karty_REC.Fields("Lp").Value <> Autonumer Then
+                If Nr_karty_REC.Fields("Lp").Value <> Autonumer Or Jaka_czynnosc = "nowa" Then
                     Istnieje = Nr_karty_REC.Fields("Nazwisko").Value & " " & Nr_karty_REC.Fields("Imie").Value
                 End If
             End If

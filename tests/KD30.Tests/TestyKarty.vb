@@ -38,10 +38,11 @@ Public Class TestyKarty
 
     <Test>
     Public Sub Karta_z_innymi_znakami_lub_cudza_jest_odrzucana()
-        Nowa_osoba("Kowalska", "0A1B2C3G")
-        Assert.That(Komunikaty.Last(), Does.Contain("Dopuszczalne znaki"))
+        Klik(Okno.TabelaZa, 0)
         Nowa_osoba("Kowalska", "11223344")
         Assert.That(Komunikaty, Has.Some.Contains("posiada ją Nowak Jan"))
+        Nowa_osoba("Kowalska", "0A1B2C3G")
+        Assert.That(Komunikaty.Last(), Does.Contain("Dopuszczalne znaki"))
         Assert.That(Zapytanie("SELECT Lp FROM zaloga").Count, Iz.EqualTo(1))
     End Sub
 
