@@ -111,7 +111,6 @@ Partial Public Class Konfiguracja
             Odbiermirs.Start()
             WysyUDP = System.Text.Encoding.Default.GetBytes(RozkodowaneDane)
             Client.Send(WysyUDP, WysyUDP.Length, RClient)
-            Przyszlo_LAN = ""
             ' Timer is in seconds, and storing it in an Integer rounds it, so the wait lasts
             ' roughly 1.5 to 2.5 seconds.
             CzasStart = DateAndTime.Timer

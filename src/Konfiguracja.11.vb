@@ -67,7 +67,6 @@ moz:
         ' ANSI code page.
         dane = System.Text.Encoding.Default.GetBytes(BK)
         Client.Send(dane, dane.Length, EP)
-        Przyszlo_LAN = ""
         ' Timer is a Double but CzasStart is an Integer, so the start time is rounded. For
         ' example, 100.3 gives 100 and a wait of about 1.7 s, while 100.7 gives 101 and a wait of
         ' about 2.3 s.

@@ -132,7 +132,6 @@ Sleep_Ponownie:
         Odbior.Start()
         RozkazDoNadania_Tablica = System.Text.Encoding.Default.GetBytes(RozkazDoNadania)
         Client.Send(RozkazDoNadania_Tablica, RozkazDoNadania_Tablica.Length, Komp)
-        Przyszlo_LAN = ""
         ' Timer gives seconds since midnight as a Single. Storing it in an Integer rounds it, so
         ' the wait lasts between about 1.5 and 2.5 seconds.
         CzasStart = Microsoft.VisualBasic.DateAndTime.Timer()

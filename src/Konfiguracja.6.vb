@@ -166,7 +166,6 @@ Partial Public Class Konfiguracja
         wysylka = System.Text.Encoding.Default.GetBytes(byteToSend)
         Client.Send(wysylka, wysylka.Length, AnyIpEndPoint2)
 
-        Przyszlo_LAN = ""
         CzasStart = DateAndTime.Timer
         ' Tasma runs 0 to 3; it is set to 1 once the frame is sent and back to 0 when the method
         ' ends.

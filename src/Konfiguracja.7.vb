@@ -65,7 +65,6 @@ Partial Class Konfiguracja
             thread1.Start()
             Dim sendbuf As Byte() = Encoding.Default.GetBytes(Byte2send)
             Client.Send(sendbuf, sendbuf.Length, ip)
-            Przyszlo_LAN = ""
             ' Timer counts seconds since midnight, so this waits about two seconds for a reply.
             CzasStart = DateAndTime.Timer
             Do While CzasStart + 2 > DateAndTime.Timer

@@ -113,7 +113,6 @@ Partial Public Class Konfiguracja
             Watek.Start()
             Dane = Encoding.Default.GetBytes(Ramka)
             Zmienne_publiczne.Client.Send(Dane, Dane.Length, Odbiorca)
-            Przyszlo_LAN = ""
             CzasStart = CInt(DateAndTime.Timer)
             ' CInt(Timer) rounds seconds-since-midnight, so the wait lasts roughly 1.5 to 2.5
             ' seconds; DoEvents keeps the form painting meanwhile.

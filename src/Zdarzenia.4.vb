@@ -113,8 +113,6 @@ next_rekord:
             Client.Send(A, A.Length, addr)
 
 
-            ' Cleared again just before waiting, so only data arriving after this send is parsed.
-            Przyszlo_LAN = ""
             CzasStart = DateAndTime.Timer
 
             ' Waits at most 2 seconds. DoEvents keeps the form responsive while the reply comes

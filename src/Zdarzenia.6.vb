@@ -122,7 +122,6 @@ Partial Public Class Zdarzenia
             Dana = System.Text.Encoding.Default.GetBytes(dd)
             Client.Send(Dana, Dana.Length, EPNadajeNaLANX)
 
-            Przyszlo_LAN = ""
 
             ' CzasStart is an Integer, so the start time is rounded to a whole second and the wait
             ' lasts roughly 1.5 to 2.5 seconds.

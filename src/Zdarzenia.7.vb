@@ -112,7 +112,6 @@ Partial Public Class Zdarzenia
             ' no longer be 25 bytes.
             returnData = System.Text.Encoding.Default.GetBytes(sendBytes)
             Client.Send(returnData, returnData.Length, ipep)
-            Przyszlo_LAN = ""
             CzasStart = DateAndTime.Timer
             ' CzasStart holds whole seconds, so the wait is about two seconds, not exact; DoEvents
             ' keeps the window responsive while the receive thread fills Przyszlo_LAN.
