@@ -40,6 +40,8 @@ Public Class Archiwum
         TabelaBR.RowsDefaultCellStyle.SelectionBackColor = Color.Yellow
         TabelaBR.RowsDefaultCellStyle.SelectionForeColor = Color.Black
         Ktora = TabelaBR.CurrentRow.Cells("Num").Value
+        ' A passage picked on the previous controller no longer filters the search.
+        Ktory_GS = "99"
         TabelaGS.Visible = True
         ' Only passages Ln0 to Ln3 with a non-empty name are listed. Their two-digit index becomes
         ' the [GS] filter.
@@ -81,7 +83,7 @@ Public Class Archiwum
         Dim rst As New ADODB.Recordset
         rst.ActiveConnection = cnn
         rst.Open(zapytanie, cnn, 2, 3)
-        While rst.EOF = False
+        While rst.State = 1 AndAlso rst.EOF = False
             ' The fourth value fills the NumKarty column that the click handler reads as the card
             ' selection.
             TabelaZa.Rows.Add(rst.Fields("Lp").Value, rst.Fields("Nazwisko").Value & " " & rst.Fields("Imie").Value, rst.Fields("Dzial").Value, rst.Fields("NumKarty").Value)
@@ -99,7 +101,7 @@ Public Class Archiwum
         Dim rst As New ADODB.Recordset
         rst.ActiveConnection = cnn
         rst.Open(zapytanie, cnn, 2, 3)
-        While rst.EOF = False
+        While rst.State = 1 AndAlso rst.EOF = False
             TabelaBR.Rows.Add(rst.Fields("Num").Value, rst.Fields("Nazwa").Value, rst.Fields("Typ").Value, rst.Fields("Ln0").Value, rst.Fields("Ln1").Value, rst.Fields("Ln2").Value, rst.Fields("Ln3").Value, rst.Fields("Ln4").Value, rst.Fields("Ln5").Value, rst.Fields("Ln6").Value, rst.Fields("Ln7").Value)
             rst.MoveNext()
         End While
@@ -107,8 +109,8 @@ Public Class Archiwum
         cnn.Close()
     End Sub
     ''' <summary>
-    ''' Restores the no-filter sentinels and hides the selections again. The staff list is cleared
-    ''' too and is reloaded only on form load.
+    ''' Restores the no-filter sentinels and hides the selections again. The staff list is loaded
+    ''' again, so a person can be picked for the next search or RCP sheet.
     ''' </summary>
     Private Sub Klawisz_Wyczysc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Wyczysc.Click
         On Error Resume Next
@@ -122,7 +124,7 @@ Public Class Archiwum
         Ktory_GS = "99"
         Ktora_Karta = "FFFFFFFF"
         TabelaRaport.Rows.Clear()
-        TabelaZa.Rows.Clear()
+        Wpisywanie_tabeli_zaloga()
     End Sub
     Private Sub Klawisz_Szukaj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Szukaj.Click
         On Error Resume Next
@@ -157,10 +159,10 @@ Public Class Archiwum
         '*********************************************************************************************
         If Ktora = "999" Then
         Else
-            ' This overwrites the stored selection with its Dec_Hex form, the form matched against
-            ' [Linia]. The displayed value goes back through Hex_Dec below.
-            Ktora = Zmienne_publiczne.Dec_Hex(Ktora)
-            zapytanie = zapytanie & " AND [Linia] LIKE '" & Replace(Ktora, "'", "''") & "%'"
+            ' The stored selection is matched against [Linia] in its Dec_Hex form and itself stays
+            ' unchanged, so a repeated search converts it only once. The displayed value goes back
+            ' through Hex_Dec below.
+            zapytanie = zapytanie & " AND [Linia] LIKE '" & Replace(Zmienne_publiczne.Dec_Hex(Ktora), "'", "''") & "%'"
         End If
         '*********************************************************************************************
         If Ktory_GS = "99" Then
@@ -178,7 +180,7 @@ Public Class Archiwum
         rst.ActiveConnection = cnn
         rst.Open(zapytanie, cnn, 2, 3)
 
-        While rst.EOF = False
+        While rst.State = 1 AndAlso rst.EOF = False
             Nr_karty = ""
             Nr_karty = rst.Fields("NrKarty").Value
 
@@ -306,6 +308,9 @@ Public Class Archiwum
                 "Uwagi NVarChar(50) NULL)"
         cnn.Execute(zapytanie)
         Sleep(300)
+        ' Errors skipped so far are cleared. A missing template leaves the connection closed, so
+        ' opening the sheet fails too, and any failure from here on is reported instead of success.
+        Err.Clear()
         ' Cursor 3 with lock 3 is a static cursor with optimistic locking, which allows AddNew and
         ' Update on the sheet.
         rst.Open("Select * from [Arkusz1$]", cnn, 3, 3)
@@ -334,7 +339,11 @@ Public Class Archiwum
             rst.Fields(6).Value = TabelaRaport.Rows(I).Cells(6).Value
             rst.Update()
         Next I
-        MsgBox("Dane zostały zapisane", vbInformation, "Zalvanix")
+        If Err.Number = 0 Then
+            MsgBox("Dane zostały zapisane", vbInformation, "Zalvanix")
+        Else
+            MsgBox("Dane nie zostały zapisane", vbCritical, "Zalvanix")
+        End If
         rst.Close()
         cnn.Close()
         Me.Refresh()
@@ -405,6 +414,8 @@ Public Class Archiwum
                 "Wyjscie NVarChar(10) NULL)"
         cnn.Execute(zapytanie)
         Sleep(300)
+        ' As in Eksport_danych, only a failure from here on is reported instead of success.
+        Err.Clear()
         Rs2.Open("Select * from [Arkusz1$]", cnn, 3, 3)
         '**************************************************************
         '*****************************************************************************
@@ -470,7 +481,11 @@ Public Class Archiwum
             Rs.Close()
             Ktora = Ktora.AddDays(1)
         Loop
-        MsgBox("Dane zostały zapisane", vbInformation, "Zalvanix")
+        If Err.Number = 0 Then
+            MsgBox("Dane zostały zapisane", vbInformation, "Zalvanix")
+        Else
+            MsgBox("Dane nie zostały zapisane", vbCritical, "Zalvanix")
+        End If
 
         Rs2.Close()
         cnn.Close()

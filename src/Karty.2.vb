@@ -86,9 +86,9 @@ Partial Public Class Karty
     '   Opis: Wybranie pozycji z tabeli załogi
     ' ---------------------------------------------------------------------------------------------------------
     Private Sub TabelaZaloga_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabelaZa.Click
-        ' Clicking a header or an empty grid leaves no current row, and the failing read below is
-        ' then skipped.
+        ' Clicking an empty grid leaves no current row, and then nothing is read.
         On Error Resume Next
+        If TabelaZa.CurrentRow Is Nothing Then Exit Sub
         ' ustawianie właściwości komórki na żółto
         TabelaZa.RowsDefaultCellStyle.SelectionBackColor = Color.Yellow             ' kolor zaznaczonych komórek 
         ' The yellow highlight is turned on only once a staff row has been clicked.

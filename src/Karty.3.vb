@@ -96,7 +96,7 @@ Partial Public Class Karty
         Dim Tabelka_uprawnienia As ADODB.Recordset
         Dim Tabelka_parametry As ADODB.Recordset
         ' Sprawdzam wybór pracownika - 1 (linia w pom. Zaloga)
-        If Autonumer > 0 And Autonumer <= 16000 Then Else MsgBox("Proszę wskazać osobę", vbCritical, "Zalvanix") : Exit Sub
+        If Autonumer > 0 And Autonumer <= 32000 Then Else MsgBox("Proszę wskazać osobę", vbCritical, "Zalvanix") : Exit Sub
         ' Sprawdzam wybór przejścia - 2 (linia w pom. GATE)
         If Ktora >= 0 And Ktora <= 250 Then Else MsgBox("Proszę wskazać linię", vbCritical, "Zalvanix") : Exit Sub
         ' Kodowanie współrzędnych wybranych przejść z Hex na Bity - 3
@@ -180,13 +180,14 @@ Partial Public Class Karty
                 TypBR = .Fields("Typ").Value
                 AdresBR = .Fields("Adres").Value
             Else
-                ' 999 is outside the 0–250 range the buttons accept, so write and block refuse
-                ' this selection until another gate is clicked.
+                ' 999 is outside the 0–250 range the buttons accept, so this check, write and block
+                ' refuse this selection until another gate is clicked.
                 Ktora = "999"                     ' Informacja o obsługiwanym pomieszczeniu/przejściu
             End If
         End With
         Tabelka_parametry.Close()
         Polaczenie.Close()
+        If Ktora = "999" Then MsgBox("Proszę wskazać linię", vbCritical, "Zalvanix") : Exit Sub
         KodPom_szyfruj_jako_Hex()
         Uprawnienia = "7F0024" & KodPom
         Karta = edycjaKarta.Text

@@ -134,19 +134,20 @@ Partial Public Class Karty
             Nr_karty_REC = New ADODB.Recordset
             Nr_karty_REC.ActiveConnection = polacz_REC
             Nr_karty_REC.Open(tekst, polacz_REC, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-            If Nr_karty_REC.RecordCount > 0 Then
+            Do While Nr_karty_REC.State = 1 AndAlso Not Nr_karty_REC.EOF
                 'jest następna wartość
                 If Nr_karty_REC.Fields("Lp").Value <> Autonumer Or Jaka_czynnosc = "nowa" Then
                     Istnieje = Nr_karty_REC.Fields("Nazwisko").Value & " " & Nr_karty_REC.Fields("Imie").Value
                 End If
-            End If
+                Nr_karty_REC.MoveNext()
+            Loop
             Nr_karty_REC.Close()
             polacz_REC.Close()
             If Istnieje = "nie" Then
                 'Jest wolne, może być wpisane
             Else
                 MsgBox("W wykazie jest już karta o takim numerze, posiada ją " & Istnieje, MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton1, "Zalvanix")
-                GoTo Dalej
+                Exit Sub
             End If
         End If
 
@@ -190,17 +191,24 @@ Partial Public Class Karty
         Nr_karty_REC.Fields("Dzial").Value = edycjaDzial.Text
         Nr_karty_REC.Fields("NumKarty").Value = edycjaKarta.Text
         Nr_karty_REC.Fields("PopKarta").Value = edycjaPoprzednia.Text
+        Nr_karty_REC.Fields("Uwagi").Value = edycjaUwagi.Text
 
-        Nr_karty_REC.Fields("Wazna").Value = ""
-        Nr_karty_REC.Fields("Progr").Value = ""
-        Nr_karty_REC.Fields("KodExportu").Value = ""
+        ' Only a new entry gets the default access settings; an edit keeps the stored ones.
+        If Jaka_czynnosc = "nowa" Then
+            Nr_karty_REC.Fields("Wazna").Value = ""
+            Nr_karty_REC.Fields("Progr").Value = ""
+            Nr_karty_REC.Fields("KodExportu").Value = ""
 
-        Nr_karty_REC.Fields("KodDni").Value = "7F"
-        Nr_karty_REC.Fields("OdGodz").Value = "00"
-        Nr_karty_REC.Fields("DoGodz").Value = "24"
+            Nr_karty_REC.Fields("KodDni").Value = "7F"
+            Nr_karty_REC.Fields("OdGodz").Value = "00"
+            Nr_karty_REC.Fields("DoGodz").Value = "24"
+        End If
 
         KodPom_szyfruj_jako_Hex()
         Nr_karty_REC.Fields("KodPom").Value = Hex_Dec(KodPom)
+        ' zaloga has no KodPom, KodDni, OdGodz or DoGodz column, so those writes are skipped; their
+        ' errors are cleared so that only a failed update is reported below.
+        Err.Clear()
         Nr_karty_REC.Update()
 
         Autonumer = Nr_karty_REC.Fields("Lp").Value
@@ -208,6 +216,9 @@ Partial Public Class Karty
 
         Nr_karty_REC.Close()
         polacz_REC.Close()
+        ' A failed update, for example with the database unavailable, keeps the entry in the edit
+        ' frame instead of reporting it as saved.
+        If Err.Number <> 0 Then MsgBox("Dane nie zostały zapisane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         Klawisz_Edycja.Enabled = True
         Klawisz_Usun_karte.Enabled = True
         edycjaKod.Visible = True
@@ -310,7 +321,7 @@ Dalej:
         Nr_karty_REC = New ADODB.Recordset
         Nr_karty_REC.ActiveConnection = polacz_REC
         Nr_karty_REC.Open(strWork, polacz_REC, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do While Not Nr_karty_REC.EOF
+        Do While Nr_karty_REC.State = 1 AndAlso Not Nr_karty_REC.EOF
             'zapis jest
             If Nr_karty_REC.Fields("Nazwa").Value = "bez centrali" Or Nr_karty_REC.Fields("Nazwa").Value = "centrala" Then GoTo Dalej
 

@@ -130,7 +130,7 @@ nastepne:       '------------------------------Polecenia dla Ethenetu
         Client.Send(TsendBytes, TsendBytes.Length, remoteep)
         ' Waits about two seconds. DoEvents keeps the form responsive while the reply is polled.
         CzasStart = DateAndTime.Timer
-        Do While (CzasStart + 2) > DateAndTime.Timer
+        Do While (CzasStart + 2) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
             ' A reply needs at least 25 characters and must start with EB to be decoded.
             If Len(Przyszlo_LAN) > 24 Then

@@ -81,7 +81,7 @@ Partial Public Class Karty
             ' Waits about two seconds, with DoEvents keeping the form responsive while
             ' Przyszlo_LAN is polled. CzasStart is Integer, so the rounded start makes the wait
             ' anywhere from about 1.5 to 2.5 seconds.
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 Application.DoEvents()
                 ' Needs at least 25 characters starting with &HEB. Bytes past the 25th are
                 ' ignored, and the first such frame ends the wait.

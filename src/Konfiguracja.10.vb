@@ -58,6 +58,8 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
             Dim RClient As IPEndPoint
@@ -114,7 +116,7 @@ Partial Public Class Konfiguracja
             ' Timer is in seconds, and storing it in an Integer rounds it, so the wait lasts
             ' roughly 1.5 to 2.5 seconds.
             CzasStart = DateAndTime.Timer
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 ' Keeps the form painting and handling input while the reply is polled.
                 System.Windows.Forms.Application.DoEvents()
                 ' Parsing starts only once more than 24 characters, one full frame, have arrived.

@@ -60,6 +60,8 @@ Sleep_Ponownie:
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         Dim RozkazDoNadania As String
         Dim Odbior As Threading.Thread
@@ -135,7 +137,7 @@ Sleep_Ponownie:
         ' Timer gives seconds since midnight as a Single. Storing it in an Integer rounds it, so
         ' the wait lasts between about 1.5 and 2.5 seconds.
         CzasStart = Microsoft.VisualBasic.DateAndTime.Timer()
-        Do While CzasStart + 2 > Microsoft.VisualBasic.DateAndTime.Timer()
+        Do While CzasStart + 2 > Microsoft.VisualBasic.DateAndTime.Timer() And Microsoft.VisualBasic.DateAndTime.Timer() > CzasStart - 1
             ' Keeps the form and the progress bar responsive while Przyszlo_LAN is filled.
             System.Windows.Forms.Application.DoEvents()
             ' Greater than 24 means all 25 reply bytes have arrived.

@@ -85,10 +85,8 @@ Partial Public Class Konfiguracja
             Dim objRecordSet As ADODB.Recordset
             objConnection.Open(string_bazy)
             Dim Tresc_zapytania As String
-            ' LIKE with a trailing % matches by prefix. With Ktora = 1 the pattern '1%' also
-            ' matches Num 10 to 19 and 100 to 199, and the fields come from the first row the
-            ' recordset holds.
-            Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+            ' LIKE without a wildcard matches only the row whose Num equals Ktora.
+            Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
             objRecordSet = New ADODB.Recordset
             objRecordSet.ActiveConnection = objConnection
             ' The 3, 3 arguments are adOpenStatic and adLockOptimistic. The static cursor gives
@@ -134,7 +132,7 @@ Partial Public Class Konfiguracja
                 Parametr.CurrentRow.Cells("Godzina").Value = Od9A & ":" & Od10A
                 Dim objRecordSet3 As ADODB.Recordset
                 Dim Tresc_zapytania3 As String
-                Tresc_zapytania3 = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Tresc_zapytania3 = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 objRecordSet3 = New ADODB.Recordset
                 objRecordSet3.ActiveConnection = objConnection
                 objRecordSet3.Open(Tresc_zapytania, objConnection, 3, 3)
@@ -297,6 +295,8 @@ Partial Public Class Konfiguracja
             Wpisz_nazwy_bramek()
             Dodawanie_linii_do_pliku_zaloga()
         Else
+            ' After a clock set or an IP change Ktora is 999, so a row must be read again first.
+            If (Ktora >= 0 And Ktora <= 250) = False Then MsgBox("Proszę wskazać linie", 16, "Zalvanix") : Exit Sub
 
             Tasma.Maximum = 10
             Tasma.Value = 0
@@ -316,7 +316,7 @@ Partial Public Class Konfiguracja
                 Dim objRecordSet As ADODB.Recordset
                 objConnection.Open(string_bazy)
                 Dim Tresc_zapytania As String
-                Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 objRecordSet = New ADODB.Recordset
                 objRecordSet.ActiveConnection = objConnection
                 objRecordSet.Open(Tresc_zapytania, objConnection, 3, 3)
@@ -393,7 +393,7 @@ Partial Public Class Konfiguracja
                 Dim objRecordSet As ADODB.Recordset
                 objConnection.Open(string_bazy)
                 Dim Tresc_zapytania As String
-                Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+                Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 objRecordSet = New ADODB.Recordset
                 objRecordSet.ActiveConnection = objConnection
                 objRecordSet.Open(Tresc_zapytania, objConnection, 3, 3)

@@ -65,6 +65,7 @@ Partial Public Class Konfiguracja
         Od23A = ""
         Od24A = ""
         Od25A = ""
+        Przyszlo_LAN = ""
 
         Dim Prog_Wcisniety As String
         Dim LICZIX As Integer
@@ -134,10 +135,12 @@ Partial Public Class Konfiguracja
             S7 = 0
             S8 = 0
             S9 = 0
+            Err.Clear()
             S10 = CInt(Podane_IP_1)
             S11 = CInt(Podane_IP_2)
             S12 = CInt(Podane_IP_3)
             S13 = CInt(Podane_IP_4)
+            If Err.Number <> 0 Then MsgBox("proszę wpisać Adres IP", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
             S14 = 0
             S15 = 0
             S16 = (S1 + S2 + S3 + S4 + S5 + S6 + S7 + S8 + S9 + S10 + S11 + S12 + S13 + S14 + S15) Mod 256
@@ -163,7 +166,7 @@ Partial Public Class Konfiguracja
             ' the form responsive while Przyszlo_LAN is polled.
             CzasStart = DateAndTime.Timer
             Dim Czy_ok_polecenie_adres As String = ""
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 System.Windows.Forms.Application.DoEvents()
                 If Len(Przyszlo_LAN) > 24 Then
                     ' A reply starting with byte EB is read as 25 single bytes; any other reply of
@@ -288,21 +291,21 @@ Partial Public Class Konfiguracja
                 MsgBox("Polecenie zostało wykonane", MsgBoxStyle.Information, "Zalvanix")
             Else
                 MsgBox("Adres IP nie został wpisany do sterownika", MsgBoxStyle.Critical, "Zalvanix")
+                GoTo Jezeli_albo_anuluj
             End If
         End If
 
-        ' This database update runs whether or not the controller confirmed the change; only
-        ' Cancel at the PROG question skips it.
+        ' This database update runs only when the controller confirmed the change.
         Dim Porownanie_przycisk2 As String
 
         Porownanie_przycisk2 = "SELECT * FROM gate WHERE [Nazwa] LIKE 'centrala' "
         If Ktora >= 0 And Ktora <= 250 Then
-            ' LIKE with a trailing % matches every Num beginning with the digits of Ktora, and the
-            ' first matching row is the one updated; if no row matches, the field writes fail and
-            ' are skipped.
-            Porownanie_przycisk2 = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+            ' Only the row whose Num equals Ktora is updated; if no row matches, the field writes
+            ' fail and the user is told the address was not saved.
+            Porownanie_przycisk2 = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
         End If
 
+        Err.Clear()
         Dim connection345 As New ADODB.Connection
         connection345.Open(string_bazy)
         Dim recordset345 As New ADODB.Recordset
@@ -311,6 +314,7 @@ Partial Public Class Konfiguracja
         recordset345.Fields("Transmisja").Value = "LAN"
         recordset345.Fields("Adres").Value = KodIP.Text
         recordset345.Update()
+        If Err.Number <> 0 Then MsgBox("Adres IP nie został zapisany w bazie", MsgBoxStyle.Critical, "Zalvanix")
         recordset345.Close()
         connection345.Close()
         ' The ARP entry for the new address is removed before sending and again here;

@@ -164,7 +164,7 @@ Partial Public Class Konfiguracja
 			CzasStart = DateAndTime.Timer
 			' Timer counts seconds, so each attempt waits about 2 seconds. DoEvents keeps the form
 			' responsive while the listener fills Przyszlo_LAN.
-			Do While (CzasStart + 2) > DateAndTime.Timer
+			Do While (CzasStart + 2) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
 				System.Windows.Forms.Application.DoEvents()
 				' At least 25 characters are needed before any field can be read.
 				If Len(Przyszlo_LAN) > 24 Then

@@ -174,7 +174,7 @@ Partial Public Class Konfiguracja
 
         ' Polls for up to two seconds; DoEvents keeps the window responsive while Przyszlo_LAN
         ' fills.
-        While CzasStart + 2 > DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
             ' A full reply is at least 25 characters.
             If Len(Przyszlo_LAN) > 24 Then

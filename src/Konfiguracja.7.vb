@@ -21,7 +21,7 @@ Partial Class Konfiguracja
         Tasma.Value = "0"
         Do
             ' Clears the previous attempt's reply so an old frame is not taken as the new answer.
-            Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0 : Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = "" : Przyszlo_LAN = ""
+            Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0 : Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = "" : Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = "" : Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0 : Przyszlo_LAN = ""
             Dim thread1 As Thread
             Dim ip As IPEndPoint
             Dim bajt1 As String = "EB"
@@ -67,7 +67,7 @@ Partial Class Konfiguracja
             Client.Send(sendbuf, sendbuf.Length, ip)
             ' Timer counts seconds since midnight, so this waits about two seconds for a reply.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 ' Keeps the window responsive while the receiver thread fills Przyszlo_LAN.
                 Application.DoEvents()
                 ' A full reply is 25 bytes; shorter data keeps waiting.

@@ -325,7 +325,7 @@ Partial Public Class Konfiguracja
                 rst.Open(zapytanie, cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             End If
         End If
-        While rst.EOF = False
+        While rst.State = 1 AndAlso rst.EOF = False
             ' Only status "B" is shown in the grid. Any other status, Null included, is left
             ' blank.
             If "A" & rst.Fields("Status").Value = "AB" Then
@@ -353,6 +353,7 @@ Partial Public Class Konfiguracja
         Dim zapytanie As String = "ALTER TABLE zaloga ADD " & Column1 & " NVarChar(8) NULL"
 
         cnn.Execute(zapytanie)
+        cnn.Close()
 
     End Sub
     '*************************************************************
@@ -389,7 +390,7 @@ Partial Public Class Konfiguracja
         Tasma.Value = 0
         Dim i As Integer = 0
 
-        Do Until rst.EOF = True
+        Do Until rst.State <> 1 OrElse rst.EOF = True
             i = i + 1
             Tasma.Value = i
 
@@ -411,8 +412,12 @@ Partial Public Class Konfiguracja
     Private Sub KD4_kasowanie_zdarzen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KD4_kasowanie_zdarzen.Click
         On Error Resume Next
         X_Kasowanie_Zdarzen_RAM()
-        ' This message is shown whether or not X_Kasowanie_Zdarzen_RAM raised an error.
-        MsgBox("Pamięć zdarzeń została skasowana", MsgBoxStyle.Information, "Zalvanix")
+        ' X_Kasowanie_Zdarzen_RAM sets Blad_Odczytu_Danych to "tak" when all its attempts fail.
+        If Blad_Odczytu_Danych = "tak" Then
+            MsgBox("Program nie może połączyć się z kontrolerem", 16, "Zalvanix")
+        Else
+            MsgBox("Pamięć zdarzeń została skasowana", MsgBoxStyle.Information, "Zalvanix")
+        End If
     End Sub
 
     '***************************************************************

@@ -59,6 +59,8 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
             Dim Watek As Thread
             Dim Odbiorca As IPEndPoint
@@ -116,7 +118,7 @@ Partial Public Class Konfiguracja
             CzasStart = CInt(DateAndTime.Timer)
             ' CInt(Timer) rounds seconds-since-midnight, so the wait lasts roughly 1.5 to 2.5
             ' seconds; DoEvents keeps the form painting meanwhile.
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 Application.DoEvents()
                 ' Mid reads up to position 25, so at least 25 characters must have arrived.
                 If Len(Przyszlo_LAN) > 24 Then

@@ -46,6 +46,7 @@ Public Class Start
         Rejestr_Windows = Registry.CurrentUser.OpenSubKey("Control Panel\Desktop\", True)
 
         DPI_Windows = Rejestr_Windows.GetValue("LogPixels")
+        Rejestr_Windows.Close()
         If DPI_Windows = "96" Then
         ElseIf DPI_Windows = "120" Or DPI_Windows = "144" Then
             MsgBox("Komputer ma ustawioną funkcję wyświetlania powiększonych znaków" & vbCrLf & _
@@ -373,7 +374,7 @@ Public Class Start
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ADD KD NVarChar(3) NULL")
                 ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
-                Do While Not ado_recordsetXX.EOF
+                Do While ado_recordsetXX.State = 1 AndAlso Not ado_recordsetXX.EOF
                     ado_recordsetXX.Fields.Item("KD").Value = "tak"
                     ado_recordsetXX.Update()
                     ado_recordsetXX.MoveNext()
@@ -385,7 +386,7 @@ Public Class Start
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ADD RCP NVarChar(3) NULL")
                 ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
-                Do While Not ado_recordsetXX.EOF
+                Do While ado_recordsetXX.State = 1 AndAlso Not ado_recordsetXX.EOF
                     ado_recordsetXX.Fields.Item("RCP").Value = "nie"
                     ado_recordsetXX.Update()
                     ado_recordsetXX.MoveNext()
@@ -397,7 +398,7 @@ Public Class Start
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ADD Przepustki NVarChar(3) NULL")
                 ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
-                Do While Not ado_recordsetXX.EOF()
+                Do While ado_recordsetXX.State = 1 AndAlso Not ado_recordsetXX.EOF()
                     ado_recordsetXX.Fields.Item("Przepustki").Value = "nie"
                     ado_recordsetXX.Update()
                     ado_recordsetXX.MoveNext()

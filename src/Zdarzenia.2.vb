@@ -89,9 +89,8 @@ Partial Public Class Zdarzenia
         Dim baza As Connection
         Dim baza_rs As Recordset
         Dim zapytanie As String
-        ' This is a prefix match, so Ktora "1" also matches Num "10" or "12"; fields are read from
-        ' the first matching record.
-        zapytanie = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+        ' Only the record whose Num equals Ktora matches.
+        zapytanie = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
         ' The flag must be "nie" before the exchange, because the reply is accepted only if it is
         ' still "nie" afterwards.
         Blad_Odczytu_Danych = "nie"
@@ -191,7 +190,7 @@ Partial Public Class Zdarzenia
         Dim baza As Connection
         Dim baza_rs As Recordset
         Dim zapytanie As String
-        zapytanie = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "%' "
+        zapytanie = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
 
         baza = New Connection
         baza.Open(string_bazy)

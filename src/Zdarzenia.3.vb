@@ -16,14 +16,13 @@ Partial Public Class Zdarzenia
         Dim sTmpPlik As String = Zmienne_publiczne.FolderPlikow & "\tmp.txt"
         Kill(sTmpPlik)
         Sleep(500)
-        Dim sXsTmpPlik As String = "\" & Zmienne_publiczne.FolderPlikow & "\tmp.txt"
+        Dim sXsTmpPlik As String = Zmienne_publiczne.FolderPlikow & "\tmp.txt"
         If My.Computer.FileSystem.FileExists(sXsTmpPlik) Then
             MsgBox("Nie został usunięty plik tymczasowy", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
-        ' Takes the year, month and day from the date text at positions 1-4, 6-7 and 9-10, so it
-        ' relies on a year-month-day short date format.
-        DataDzisiejsza = Mid(Today, 1, 4) & Mid(Today, 6, 2) & Mid(Today, 9, 2)
+        ' yyyyMMdd from the date's parts, so it does not depend on the short date format.
+        DataDzisiejsza = Today.Year & Mid(Today.Month + 100, 2, 2) & Mid(Today.Day + 100, 2, 2)
         AdresBR = "XX"
 
         Dim conn As ADODB.Connection

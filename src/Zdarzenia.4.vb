@@ -37,7 +37,7 @@ Partial Public Class Zdarzenia
         ' frame. The 11th checksum failure overall sets the error flag and stops.
         Testowa = 10
 
-        Tasma.Maximum = 4
+        Tasma.Maximum = 10
         Tasma.Value = "0"
 
         ' The read always starts at memory address zero.
@@ -48,8 +48,8 @@ Partial Public Class Zdarzenia
 
         Do
 next_rekord:
-            Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
-            Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
+            Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0 : Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0
+            Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = "" : Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
             Dim EBch, BBch, Komendach, Ktorach, Adres_HHIch, Adres_HIch, Adres_LOch, Godziny, Minuty As String
@@ -117,7 +117,7 @@ next_rekord:
 
             ' Waits at most 2 seconds. DoEvents keeps the form responsive while the reply comes
             ' in.
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 System.Windows.Forms.Application.DoEvents()
 
                 If Len(Przyszlo_LAN) > 24 Then
@@ -230,14 +230,17 @@ next_rekord:
             txtRekord.Refresh()
 
             ' Each file is opened and closed per record, so every line is written before the next
-            ' request.
+            ' request. A failed write stops the read as an error, so the events stay in the device.
+            Err.Clear()
             FileOpen(1, FolderPlikow & "\Rptxt\" & DataDzisiejsza & ".txt", OpenMode.Append)
             PrintLine(1, Od1A & Od2A & Od3A & Od4A & Dec_Hex(Ktora) & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & Od24A & Od25A)
             FileClose(1)
+            If Err.Number <> 0 Then Blad_Odczytu_Danych = "tak" : Exit Do
 
             FileOpen(2, FolderPlikow & "\tmp.txt", OpenMode.Append)
             PrintLine(2, Od1A & Od2A & Od3A & Od4A & Dec_Hex(Ktora) & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & Od24A & Od25A)
             FileClose(2)
+            If Err.Number <> 0 Then Blad_Odczytu_Danych = "tak" : Exit Do
 
             ' Only type E6 advances the address. Other types re-read the same address on each
             ' pass.

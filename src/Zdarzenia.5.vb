@@ -150,7 +150,7 @@ Partial Public Class Zdarzenia
 
             ' Timer counts seconds, and CInt rounds it, so the wait lasts about 1.5 to 2.5 s.
             CzasStart = CInt(DateAndTime.Timer)
-            Do Until CzasStart + 2 <= DateAndTime.Timer
+            Do Until CzasStart + 2 <= DateAndTime.Timer Or DateAndTime.Timer <= CzasStart - 1
                 Application.DoEvents()
 
                 ' A whole reply is 25 bytes, and nothing is parsed before then.

@@ -58,6 +58,8 @@ Partial Public Class Zdarzenia
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
             Dim dd As String ' - dane do wysłania
@@ -126,7 +128,7 @@ Partial Public Class Zdarzenia
             ' CzasStart is an Integer, so the start time is rounded to a whole second and the wait
             ' lasts roughly 1.5 to 2.5 seconds.
             CzasStart = DateAndTime.Timer
-            Do While (CzasStart + 2 > DateAndTime.Timer)  ' Timer = liczba sekund, które upłynęły od północy
+            Do While (CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1)  ' Timer = liczba sekund, które upłynęły od północy
                 ' This loop runs on the form's thread, and DoEvents keeps the form and the
                 ' progress bar responsive during the wait.
                 Application.DoEvents()

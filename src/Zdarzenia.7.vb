@@ -62,6 +62,8 @@ Partial Public Class Zdarzenia
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
             Dim newThread As Thread
             Dim ipep As IPEndPoint
@@ -115,7 +117,7 @@ Partial Public Class Zdarzenia
             CzasStart = DateAndTime.Timer
             ' CzasStart holds whole seconds, so the wait is about two seconds, not exact; DoEvents
             ' keeps the window responsive while the receive thread fills Przyszlo_LAN.
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 Application.DoEvents()
                 ' All 25 bytes of the reply must have arrived.
                 If Len(Przyszlo_LAN) > 24 Then
@@ -217,7 +219,7 @@ Partial Public Class Zdarzenia
         adoRs = New Recordset
         adoRs.ActiveConnection = adoc
         adoRs.Open(adoSQL, adoc, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        While adoRs.EOF = False
+        While adoRs.State = 1 AndAlso adoRs.EOF = False
             ' Only a Status of exactly "B" gives the row its third cell; any other value, empty
             ' included, adds just Num and Nazwa.
             If "A" & adoRs.Fields("Status").Value = "AB" Then

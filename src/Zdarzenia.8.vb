@@ -205,6 +205,9 @@ ReadDataBackwards:     ''''''''''''''''''''''''''''''''''
         Me.Refresh()
         Tasma.Minimum = 0 : Tasma.Maximum = ile_danych_czytam : Tasma.Value = 0
 
+        ' Errors skipped while counting are cleared, so only failed database writes are counted.
+        Dim Nie_zapisane As Integer = 0
+        Err.Clear()
         Dim cn As New ADODB.Connection
         cn.Open(string_bazy)
 
@@ -252,6 +255,7 @@ Analiza:     '''''''''''''''''''''''''''''
             End If
             zapytanie.Close()
             zapytanie = Nothing
+            If Err.Number <> 0 Then Nie_zapisane = Nie_zapisane + 1 : Err.Clear()
 
             Tasma.Value = Tasma.Value + 1
             GoTo Analiza
@@ -263,6 +267,7 @@ Analiza:     '''''''''''''''''''''''''''''
 
         Tasma.Value = 0
         Ramka_analiza.Visible = False
+        If Nie_zapisane > 0 Then MsgBox("Zdarzenia nie zostały zapisane w bazie: " & Nie_zapisane, MsgBoxStyle.Critical, "Zalvanix")
 
     End Sub
 

@@ -8,14 +8,14 @@ Public Class TestyArchiwum
     <SetUp>
     Public Sub Przygotuj()
         Katalog = Gotowa_baza()
-        Zapytanie("INSERT INTO gate (Num, Nazwa, Typ, Ln0, Ln1) VALUES (@p0, @p1, @p2, @p3, @p4)", "0", "Biuro", "E6", "Wejście", "Magazyn")
+        Zapytanie("INSERT INTO gate (Num, Nazwa, Typ, Ln0, Ln1) VALUES (@p0, @p1, @p2, @p3, @p4)", "16", "Biuro", "E6", "Wejście", "Magazyn")
         Zapytanie("INSERT INTO zaloga (Nazwisko, Imie, Dzial, NumKarty) VALUES (@p0, @p1, @p2, @p3), (@p4, @p5, @p6, @p7)",
                   "Nowak", "Jan", "Biuro", "0A1B2C3D", "Kowalska", "Anna", "Hala", "11223344")
         For Each Zdarzenie In {({"0A1B2C3D000000", "20241014", "0712", "00"}), ({"0A1B2C3D000000", "20241014", "1545", "01"}),
                                ({"11223344000000", "20241014", "0800", "00"}), ({"0A1B2C3D000000", "20241015", "0705", "00"}),
                                ({"0A1B2C3D000000", "20241020", "0900", "00"})}
             Zapytanie("INSERT INTO raport (NrKarty, Data, Godzina, Linia, GS, Zdarz) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
-                      Zdarzenie(0), Zdarzenie(1), Zdarzenie(2), "00", Zdarzenie(3), "01")
+                      Zdarzenie(0), Zdarzenie(1), Zdarzenie(2), "10", Zdarzenie(3), "01")
         Next
         Okno = Otworz(Of KD30.Archiwum)()
         Okno.Od_dnia.Value = New Date(2024, 10, 14)
@@ -48,7 +48,12 @@ Public Class TestyArchiwum
         Klik(Okno.TabelaBR, 0)
         Klik(Okno.TabelaGS, 1)
         Okno.Klawisz_Szukaj.PerformClick()
+        Okno.Klawisz_Szukaj.PerformClick()
         Assert.That(Wyniki(), Iz.EqualTo({"Nowak Jan 2024-10-14 15:45 01"}))
+        ' ponowne kliknięcie sterownika kasuje wybór przejścia
+        Klik(Okno.TabelaBR, 0)
+        Okno.Klawisz_Szukaj.PerformClick()
+        Assert.That(Wyniki().Count, Iz.EqualTo(4))
         Okno.Klawisz_Wyczysc.PerformClick()
         Assert.That(Okno.TabelaRaport.Rows.Count, Iz.EqualTo(0))
         Okno.Klawisz_Szukaj.PerformClick()
@@ -76,8 +81,14 @@ Public Class TestyArchiwum
         Dim Wiersze = Arkusz(Plik_do_zapisu)
         Assert.That(Wiersze(0), Iz.EqualTo("Lp|Nazwisko_Imię|Data|Godzina|Linia|Przejście|Uwagi"))
         Assert.That(Wiersze(1), Does.StartWith("Od dnia:|"))
-        Assert.That(Wiersze.Skip(4), Iz.EqualTo({"1|Nowak Jan|2024-10-14|07:12|0|00|01", "2|Nowak Jan|2024-10-14|15:45|0|01|01",
-                                                 "3|Kowalska Anna|2024-10-14|08:00|0|00|01", "4|Nowak Jan|2024-10-15|07:05|0|00|01"}))
+        Assert.That(Wiersze.Skip(4), Iz.EqualTo({"1|Nowak Jan|2024-10-14|07:12|16|00|01", "2|Nowak Jan|2024-10-14|15:45|16|01|01",
+                                                 "3|Kowalska Anna|2024-10-14|08:00|16|00|01", "4|Nowak Jan|2024-10-15|07:05|16|00|01"}))
+        Assert.That(Komunikaty.Last(), Does.Contain("Dane zostały zapisane"))
+        ' bez szablonu Wz.xls nie ma czego zapisać
+        File.Delete(Path.Combine(Katalog, "Wz.xls"))
+        Plik_do_zapisu = Path.Combine(Katalog, "Zdarzenia2.xls")
+        Okno.Klawisz_Export.PerformClick()
+        Assert.That(Komunikaty.Last(), Does.Contain("Dane nie zostały zapisane"))
     End Sub
 
     <Test>
@@ -86,5 +97,6 @@ Public Class TestyArchiwum
         Plik_do_zapisu = Path.Combine(Katalog, "RCP.xls")
         Okno.Klawisz_RCP.PerformClick()
         Assert.That(Arkusz(Plik_do_zapisu), Iz.EqualTo({"Data|Dzien|Wejscie|Wyjscie", "2024-10-14|pn|07:12|15:45", "2024-10-15|wt|07:05", "2024-10-16|sd"}))
+        Assert.That(Komunikaty.Last(), Does.Contain("Dane zostały zapisane"))
     End Sub
 End Class

@@ -40,22 +40,34 @@ Public Class TestyKarty
     Public Sub Karta_z_innymi_znakami_lub_cudza_jest_odrzucana()
         Klik(Okno.TabelaZa, 0)
         Nowa_osoba("Kowalska", "11223344")
-        Assert.That(Komunikaty, Has.Some.Contains("posiada ją Nowak Jan"))
+        Assert.That(Komunikaty.Last(), Does.Contain("posiada ją Nowak Jan"))
+        Assert.That(Okno.edycjaNazwisko.Text, Iz.EqualTo("Kowalska"))
         Nowa_osoba("Kowalska", "0A1B2C3G")
         Assert.That(Komunikaty.Last(), Does.Contain("Dopuszczalne znaki"))
         Assert.That(Zapytanie("SELECT Lp FROM zaloga").Count, Iz.EqualTo(1))
     End Sub
 
     <Test>
+    Public Sub Niedostepna_baza_nie_jest_zapisem()
+        File.Move("C:/Zalvanix/zalvanix.mdb", "C:/Zalvanix/przeniesiona.mdb")
+        Nowa_osoba("Kowalska", "0A1B2C3D")
+        Assert.That(Komunikaty.Last(), Does.Contain("Dane nie zostały zapisane"))
+        Assert.That(Okno.edycjaNazwisko.Text, Iz.EqualTo("Kowalska"))
+    End Sub
+
+    <Test>
     Public Sub Edycja_zapisuje_a_rezygnacja_nie()
+        Zapytanie("UPDATE zaloga SET Wazna = @p0, Progr = @p1, KodExportu = @p2", "2027-12-31", "1", "X7")
         Klik(Okno.TabelaZa, 0)
         Okno.Klawisz_Edycja.PerformClick()
         Okno.edycjaNazwisko.Text = "Nowicki"
+        Okno.edycjaUwagi.Text = "nocna zmiana"
         Okno.Klawisz_Zapisz.PerformClick()
         Klik(Okno.TabelaZa, 0)
         Okno.Klawisz_Edycja.PerformClick()
         Okno.edycjaNazwisko.Text = "Nowacki"
         Okno.Klawisz_Zrezygnuj.PerformClick()
-        Assert.That(Zapytanie("SELECT Nazwisko, NumKarty FROM zaloga").Single(), Iz.EqualTo({"Nowicki", "11223344"}))
+        Assert.That(Zapytanie("SELECT Nazwisko, NumKarty, Uwagi, Wazna, Progr, KodExportu FROM zaloga").Single(),
+                    Iz.EqualTo({"Nowicki", "11223344", "nocna zmiana", "2027-12-31", "1", "X7"}))
     End Sub
 End Class

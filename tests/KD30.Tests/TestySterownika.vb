@@ -56,15 +56,43 @@ Public Class TestySterownika
         Okno.Close()
     End Sub
 
+    ' Linia 1 obok linii 10, dodanej wcześniej: odczyt i zapis dotyczą tylko linii 1
+    <Test>
+    Public Sub Linia_1_nie_jest_mylona_z_linia_10()
+        Zapytanie("INSERT INTO gate (Num, Nazwa, Adres, Transmisja, Ln0) VALUES (@p0, @p1, @p2, @p3, @p4), (@p5, @p6, @p7, @p8, @p9)",
+                  "10", "Hala", "127.0.0.2", "LAN", "Rampa", "1", "Brama", "127.0.0.2", "LAN", "Furtka")
+        Dim Okno = Otworz(Of KD30.Konfiguracja)()
+        Klik(Okno.Parametr, 2)
+        Assert.That(Okno.KD4Ln0.Text, Iz.EqualTo("Furtka"))
+        Okno.KD4Ln2.Text = "Hala"
+        Okno.Klawisz_Zapisz.PerformClick()
+        Okno.Close()
+        Assert.That(Zapytanie("SELECT Num, Ln2 FROM gate WHERE Num <> '0' ORDER BY Lp"), Iz.EqualTo({New Object() {"10", DBNull.Value}, New Object() {"1", "Hala"}}))
+    End Sub
+
     <Test>
     Public Sub Ustawienie_zegara_i_zmiana_adresu_IP()
         Dim Okno = Konfiguracja_po_kliknieciu()
         Okno.Parametr.Rows(0).Cells("Godzina").Value = ""
         Okno.Klawisz_Ustaw_czas.PerformClick()
         Assert.That(Okno.Parametr.Rows(0).Cells("Godzina").Value, Iz.EqualTo(Now.ToString("HH:mm")).Or.EqualTo(Now.AddMinutes(-1).ToString("HH:mm")))
+        ' po ustawieniu zegara zapis wymaga ponownego wskazania linii
+        Okno.Klawisz_Zapisz.PerformClick()
+        Assert.That(Komunikaty.Last(), Does.Contain("Proszę wskazać linie"))
+
+        ' pod adresem PROG nikt nie odpowiada: adres nie zmienia się ani w sterowniku, ani w bazie
+        SaveSetting("Zalvanix", "Properties", "AdresPROG", "127.0.0.4")
+        Klik(Okno.Parametr, 0)
+        Okno.KodIP.Text = "127.0.0.3"
+        Okno.Klawisz_Zmien_IP.PerformClick()
+        Assert.That(Komunikaty.Last(), Does.Contain("nie został wpisany"))
+        Assert.That(Zapytanie("SELECT Adres FROM gate").Single()(0), Iz.EqualTo("127.0.0.2"))
 
         SaveSetting("Zalvanix", "Properties", "AdresPROG", "127.0.0.2")
         Klik(Okno.Parametr, 0)
+        Okno.KodIP.Text = "127.0.O.3"
+        Okno.Klawisz_Zmien_IP.PerformClick()
+        Assert.That(Komunikaty.Last(), Does.Contain("proszę wpisać Adres IP"))
         Okno.KodIP.Text = "127.0.0.3"
         Okno.Klawisz_Zmien_IP.PerformClick()
         Assert.That(Komunikaty.Last(), Does.Contain("Polecenie zostało wykonane"))
@@ -111,12 +139,25 @@ Public Class TestySterownika
         Klik(Okno.Parametr, 0)
         Assert.That(Okno.Parametr.Rows(0).Cells("Status").Value, Iz.EqualTo("OK"))
         Assert.That(Okno.Parametr.Rows(0).Cells("Zdarzen").Value, Iz.EqualTo(2))
+        ' bez folderu dziennika odczyt jest błędem, a zdarzenia zostają w sterowniku
+        Directory.Delete("C:/Zalvanix/Rptxt", True)
+        Okno.Klawisz_Odczytaj_zdarzenia.PerformClick()
+        Assert.That(Okno.Parametr.Rows(0).Cells("Status").Value, Iz.EqualTo("ERR"))
+        Assert.That(Zapytanie("SELECT Lp FROM raport").Count, Iz.EqualTo(0))
+        Directory.CreateDirectory("C:/Zalvanix/Rptxt")
+        Klik(Okno.Parametr, 0)
         Okno.Klawisz_Odczytaj_zdarzenia.PerformClick()
         Dim Dzis = Today.ToString("yyyyMMdd")
         Assert.That(Zapytanie("SELECT NrKarty, Data, Linia, GS, Zdarz FROM raport ORDER BY Lp"), Iz.EqualTo({
             New Object() {"0A1B2C3D000000", Dzis, "00", "01", "01"}, New Object() {"0A1B2C3D000000", Dzis, "00", "00", "02"}}))
-        Assert.That(File.ReadAllLines(Directory.GetFiles("C:/Zalvanix/Rptxt").Single()).Length, Iz.EqualTo(2))
+        Assert.That(File.ReadAllLines("C:/Zalvanix/Rptxt/" & Dzis & ".txt").Length, Iz.EqualTo(2))
         Assert.That(Okno.Parametr.Rows(0).Cells("Zdarzen").Value, Iz.EqualTo(0))
+        ' zdarzenie, którego nie da się wpisać do bazy, jest zgłaszane
+        Przyloz_karte(Sterownik, "0A1B2C3D", 0)
+        Zapytanie("ALTER TABLE raport RENAME TO raport_stary")
+        Klik(Okno.Parametr, 0)
+        Okno.Klawisz_Odczytaj_zdarzenia.PerformClick()
+        Assert.That(Komunikaty.Last(), Does.Contain("nie zostały zapisane w bazie: 1"))
         Okno.Close()
     End Sub
 
