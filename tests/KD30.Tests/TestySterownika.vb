@@ -66,8 +66,13 @@ Public Class TestySterownika
         Assert.That(Okno.KD4Ln0.Text, Iz.EqualTo("Furtka"))
         Okno.KD4Ln2.Text = "Hala"
         Okno.Klawisz_Zapisz.PerformClick()
+        SaveSetting("Zalvanix", "Properties", "AdresPROG", "127.0.0.2")
+        Klik(Okno.Parametr, 2)
+        Okno.KodIP.Text = "127.0.0.3"
+        Okno.Klawisz_Zmien_IP.PerformClick()
         Okno.Close()
-        Assert.That(Zapytanie("SELECT Num, Ln2 FROM gate WHERE Num <> '0' ORDER BY Lp"), Iz.EqualTo({New Object() {"10", DBNull.Value}, New Object() {"1", "Hala"}}))
+        Assert.That(Zapytanie("SELECT Num, Ln2, Adres FROM gate WHERE Num <> '0' ORDER BY Lp"),
+                    Iz.EqualTo({New Object() {"10", DBNull.Value, "127.0.0.2"}, New Object() {"1", "Hala", "127.0.0.3"}}))
     End Sub
 
     <Test>
