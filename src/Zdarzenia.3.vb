@@ -24,6 +24,8 @@ Partial Public Class Zdarzenia
         ' yyyyMMdd from the date's parts, so it does not depend on the short date format.
         DataDzisiejsza = Today.Year & Mid(Today.Month + 100, 2, 2) & Mid(Today.Day + 100, 2, 2)
         AdresBR = "XX"
+        ' Cleared so that a line that can't be read from gate is not contacted and shows ERR.
+        TypBR = "XX" : StatusBR = "XX" : Od1A = ""
 
         Dim conn As ADODB.Connection
         Dim rs As ADODB.Recordset
