@@ -82,8 +82,8 @@ Public Class Archiwum
         cnn.Open(Zmienne_publiczne.string_bazy) 'wybor utworzonej bazy
         Dim rst As New ADODB.Recordset
         rst.ActiveConnection = cnn
-        rst.Open(zapytanie, cnn, 2, 3)
-        While rst.State = 1 AndAlso rst.EOF = False
+        rst.Open(zapytanie, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        While rst.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rst.EOF = False
             ' The fourth value fills the NumKarty column that the click handler reads as the card
             ' selection.
             TabelaZa.Rows.Add(rst.Fields("Lp").Value, rst.Fields("Nazwisko").Value & " " & rst.Fields("Imie").Value, rst.Fields("Dzial").Value, rst.Fields("NumKarty").Value)
@@ -100,8 +100,8 @@ Public Class Archiwum
         cnn.Open(Zmienne_publiczne.string_bazy) 'wybor utworzonej bazy
         Dim rst As New ADODB.Recordset
         rst.ActiveConnection = cnn
-        rst.Open(zapytanie, cnn, 2, 3)
-        While rst.State = 1 AndAlso rst.EOF = False
+        rst.Open(zapytanie, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+        While rst.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rst.EOF = False
             TabelaBR.Rows.Add(rst.Fields("Num").Value, rst.Fields("Nazwa").Value, rst.Fields("Typ").Value, rst.Fields("Ln0").Value, rst.Fields("Ln1").Value, rst.Fields("Ln2").Value, rst.Fields("Ln3").Value, rst.Fields("Ln4").Value, rst.Fields("Ln5").Value, rst.Fields("Ln6").Value, rst.Fields("Ln7").Value)
             rst.MoveNext()
         End While
@@ -178,9 +178,9 @@ Public Class Archiwum
         cnn.Open(Zmienne_publiczne.string_bazy) 'wybor utworzonej bazy
         Dim rst As New ADODB.Recordset
         rst.ActiveConnection = cnn
-        rst.Open(zapytanie, cnn, 2, 3)
+        rst.Open(zapytanie, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
-        While rst.State = 1 AndAlso rst.EOF = False
+        While rst.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rst.EOF = False
             Nr_karty = ""
             Nr_karty = rst.Fields("NrKarty").Value
 
@@ -203,7 +203,7 @@ Public Class Archiwum
                                 "' OR [NumKarty] LIKE '" & Replace(Mid(Nr_karty, 1, 8), "'", "''") & "' OR [PopKarta] LIKE '" & _
                                 Replace(Mid(Nr_karty, 1, 8), "'", "''") & "' ORDER BY Lp"
                 Dim Rs As ADODB.Recordset = New ADODB.Recordset
-                Rs.Open(Play, cnn, 2, 3)
+                Rs.Open(Play, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' With no matching employee this read fails, Resume Next skips the assignment, and
                 ' the raw card number is shown instead.
                 Nr_karty = Rs.Fields("Nazwisko").Value & " " & Rs.Fields("Imie").Value
@@ -311,9 +311,8 @@ Public Class Archiwum
         ' Errors skipped so far are cleared. A missing template leaves the connection closed, so
         ' opening the sheet fails too, and any failure from here on is reported instead of success.
         Err.Clear()
-        ' Cursor 3 with lock 3 is a static cursor with optimistic locking, which allows AddNew and
-        ' Update on the sheet.
-        rst.Open("Select * from [Arkusz1$]", cnn, 3, 3)
+        ' A static cursor with optimistic locking allows AddNew and Update on the sheet.
+        rst.Open("Select * from [Arkusz1$]", cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         ' Three lead rows come first: the start date, the end date, and a blank separator before
         ' the data.
         rst.AddNew()
@@ -416,7 +415,7 @@ Public Class Archiwum
         Sleep(300)
         ' As in Eksport_danych, only a failure from here on is reported instead of success.
         Err.Clear()
-        Rs2.Open("Select * from [Arkusz1$]", cnn, 3, 3)
+        Rs2.Open("Select * from [Arkusz1$]", cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         '**************************************************************
         '*****************************************************************************
         cnn2 = New ADODB.Connection
@@ -454,8 +453,8 @@ Public Class Archiwum
             ' first and last rows the day's earliest and latest by Lp.
             zapytanie = "SELECT * FROM raport WHERE [NrKarty] LIKE '" & Replace(txtNumerKarty.Text, "'", "''") & "%' AND [Data] ='" & Data & "' ORDER BY Lp"
             '*********************************************************************************************
-            Rs.Open(zapytanie, cnn2, 3, 3)
-            ' The static cursor (type 3) is what makes RecordCount a real count here; ADO may
+            Rs.Open(zapytanie, cnn2, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+            ' The static cursor is what makes RecordCount a real count here; ADO may
             ' report -1 for other cursor types. The first row by Lp is written as the entry
             ' whenever the day has an event.
             If Rs.RecordCount > 0 Then

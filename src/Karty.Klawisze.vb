@@ -144,10 +144,10 @@ Partial Public Class Karty
             ' An 8-character card is compared with four reply fields and a 14-character card with
             ' seven. In both cases the reply must also echo the sent permission string.
             If Od6A & Od7A & Od8A & Od9A = Karta And Od13A & Od14A & Od15A & Od16A = Uprawnienia Then
-                MsgBox("Polecenie wykonane", 64, "Zalvanix")
+                MsgBox("Polecenie wykonane", MsgBoxStyle.Information, "Zalvanix")
             Else
                 If Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A = Karta And Od13A & Od14A & Od15A & Od16A = Uprawnienia Then
-                    MsgBox("Polecenie wykonane", 64, "Zalvanix")
+                    MsgBox("Polecenie wykonane", MsgBoxStyle.Information, "Zalvanix")
                 Else
                     MsgBox("Karta nie została wpisana do urządzenia", vbCritical, "Zalvanix")
                 End If
@@ -282,10 +282,9 @@ Partial Public Class Karty
         If Autonumer > 0 And Autonumer <= 32000 Then Else MsgBox("Proszę wskazać osobę", vbCritical, "Zalvanix") : Exit Sub
         ' Sprawdzam wybór przejścia - 3 (linia w pom. GATE)
         If Ktora >= 0 And Ktora <= 250 Then Else MsgBox("Proszę wskazać linię", vbCritical, "Zalvanix") : Exit Sub
-        ' Button value 1 is OK/Cancel, and MsgBox returns 1 only for OK, so Cancel leaves both the
-        ' database and the controller untouched.
-        Zmienna_akceptacja_zmiany_hasla = MsgBox("Czy chcesz usunąć kartę z pamięci kontrolera?", 1, "Zalvanix")
-        If Zmienna_akceptacja_zmiany_hasla = "1" Then
+        ' Cancel leaves both the database and the controller untouched.
+        Zmienna_akceptacja_zmiany_hasla = MsgBox("Czy chcesz usunąć kartę z pamięci kontrolera?", MsgBoxStyle.OkCancel, "Zalvanix")
+        If Zmienna_akceptacja_zmiany_hasla = MsgBoxResult.Ok Then
             ' Blocking stores all-zero permissions in the gate's database column and sends them to
             ' the controller with card number FFFFFFFF.
             Uprawnienia = "00000000"
@@ -321,7 +320,7 @@ Partial Public Class Karty
                 ' Success is judged only by the permission fields coming back as "00000000"; the
                 ' card fields are not compared.
                 If Od13A & Od14A & Od15A & Od16A = "00000000" Then
-                    MsgBox("Karta została zablokowana - nie będze otwierała przejść podłączonych do kontrolera", 64, "Zalvanix")
+                    MsgBox("Karta została zablokowana - nie będze otwierała przejść podłączonych do kontrolera", MsgBoxStyle.Information, "Zalvanix")
                 Else
                     MsgBox("Proszę powtórzyć - karta nie została zablokowana", vbCritical, "Zalvanix")
                 End If

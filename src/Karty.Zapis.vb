@@ -134,7 +134,7 @@ Partial Public Class Karty
             Nr_karty_REC = New ADODB.Recordset
             Nr_karty_REC.ActiveConnection = polacz_REC
             Nr_karty_REC.Open(tekst, polacz_REC, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-            Do While Nr_karty_REC.State = 1 AndAlso Not Nr_karty_REC.EOF
+            Do While Nr_karty_REC.State = ObjectStateEnum.adStateOpen AndAlso Not Nr_karty_REC.EOF
                 'jest następna wartość
                 If Nr_karty_REC.Fields("Lp").Value <> Autonumer Or Jaka_czynnosc = "nowa" Then
                     Istnieje = Nr_karty_REC.Fields("Nazwisko").Value & " " & Nr_karty_REC.Fields("Imie").Value
@@ -249,7 +249,7 @@ Dalej:
 
         If Jaka_czynnosc = "nowa" Then
             'Komunikat!
-            MsgBox("Karta została wpisana do bazy w komputerze, aby mogła otwierać drzwi konieczne jest wpisanie jej do pamięci urządzeń " + Chr(13) + Chr(10) + "Prosze wskazać kolejno linie a nastepnie wcisnąć klawisz Wpisz kartę", MsgBoxStyle.Information, "Zalvanix")
+            MsgBox("Karta została wpisana do bazy w komputerze, aby mogła otwierać drzwi konieczne jest wpisanie jej do pamięci urządzeń " + vbCrLf + "Prosze wskazać kolejno linie a nastepnie wcisnąć klawisz Wpisz kartę", MsgBoxStyle.Information, "Zalvanix")
         End If
         Jaka_czynnosc = ""
 
@@ -275,12 +275,12 @@ Dalej:
         strWork = "SELECT * FROM zaloga ORDER BY Lp"
         polacz_REC = New ADODB.Connection
         polacz_REC.Open(string_bazy)
-        If polacz_REC.State = 1 Then
+        If polacz_REC.State = ObjectStateEnum.adStateOpen Then
             'połączenie aktywne
             Nr_karty_REC = New ADODB.Recordset
             Nr_karty_REC.ActiveConnection = polacz_REC
             Nr_karty_REC.Open(strWork, polacz_REC, CursorTypeEnum.adOpenForwardOnly, LockTypeEnum.adLockOptimistic)
-            If Nr_karty_REC.State = 1 Then
+            If Nr_karty_REC.State = ObjectStateEnum.adStateOpen Then
                 'rekordset aktywny
                 Do While Not Nr_karty_REC.EOF
                     'zapis jest
@@ -321,7 +321,7 @@ Dalej:
         Nr_karty_REC = New ADODB.Recordset
         Nr_karty_REC.ActiveConnection = polacz_REC
         Nr_karty_REC.Open(strWork, polacz_REC, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do While Nr_karty_REC.State = 1 AndAlso Not Nr_karty_REC.EOF
+        Do While Nr_karty_REC.State = ObjectStateEnum.adStateOpen AndAlso Not Nr_karty_REC.EOF
             'zapis jest
             If Nr_karty_REC.Fields("Nazwa").Value = "bez centrali" Or Nr_karty_REC.Fields("Nazwa").Value = "centrala" Then GoTo Dalej
 

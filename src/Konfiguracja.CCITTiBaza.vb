@@ -325,7 +325,7 @@ Partial Public Class Konfiguracja
                 rst.Open(zapytanie, cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             End If
         End If
-        While rst.State = 1 AndAlso rst.EOF = False
+        While rst.State = ADODB.ObjectStateEnum.adStateOpen AndAlso rst.EOF = False
             ' Only status "B" is shown in the grid. Any other status, Null included, is left
             ' blank.
             If "A" & rst.Fields("Status").Value = "AB" Then
@@ -390,7 +390,7 @@ Partial Public Class Konfiguracja
         Tasma.Value = 0
         Dim i As Integer = 0
 
-        Do Until rst.State <> 1 OrElse rst.EOF = True
+        Do Until rst.State <> ADODB.ObjectStateEnum.adStateOpen OrElse rst.EOF = True
             i = i + 1
             Tasma.Value = i
 
@@ -414,7 +414,7 @@ Partial Public Class Konfiguracja
         X_Kasowanie_Zdarzen_RAM()
         ' X_Kasowanie_Zdarzen_RAM sets Blad_Odczytu_Danych to "tak" when all its attempts fail.
         If Blad_Odczytu_Danych = "tak" Then
-            MsgBox("Program nie może połączyć się z kontrolerem", 16, "Zalvanix")
+            MsgBox("Program nie może połączyć się z kontrolerem", MsgBoxStyle.Critical, "Zalvanix")
         Else
             MsgBox("Pamięć zdarzeń została skasowana", MsgBoxStyle.Information, "Zalvanix")
         End If

@@ -89,9 +89,8 @@ Partial Public Class Konfiguracja
             Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
             objRecordSet = New ADODB.Recordset
             objRecordSet.ActiveConnection = objConnection
-            ' The 3, 3 arguments are adOpenStatic and adLockOptimistic. The static cursor gives
-            ' RecordCount and MoveLast, and the optimistic lock allows Update.
-            objRecordSet.Open(Tresc_zapytania, objConnection, 3, 3)
+            ' The static cursor gives RecordCount and MoveLast, and the optimistic lock allows Update.
+            objRecordSet.Open(Tresc_zapytania, objConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             AdresBR = objRecordSet.Fields("Adres").Value
             NazwaBR = objRecordSet.Fields("Nazwa").Value
             TypBR = objRecordSet.Fields("Typ").Value
@@ -135,7 +134,7 @@ Partial Public Class Konfiguracja
                 Tresc_zapytania3 = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 objRecordSet3 = New ADODB.Recordset
                 objRecordSet3.ActiveConnection = objConnection
-                objRecordSet3.Open(Tresc_zapytania, objConnection, 3, 3)
+                objRecordSet3.Open(Tresc_zapytania, objConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' Stores the model code from the reply in Typ and clears Status for the matched
                 ' row.
                 objRecordSet3.Fields("Status").Value = ""
@@ -223,9 +222,9 @@ Partial Public Class Konfiguracja
                 ' An Od2A shorter than two characters is reported as no connection. Any other code
                 ' that is not E6 is reported as an unsupported series.
                 If Len(Od2A) < 2 Then
-                    MsgBox("Program nie może połączyć się z kontrolerem", 16, "Zalvanix")
+                    MsgBox("Program nie może połączyć się z kontrolerem", MsgBoxStyle.Critical, "Zalvanix")
                 Else
-                    MsgBox("Program nie obsługuje tej serii urządzeń", 16, "Zalvanix")
+                    MsgBox("Program nie obsługuje tej serii urządzeń", MsgBoxStyle.Critical, "Zalvanix")
                 End If
                 Parametr.CurrentRow.Cells("Status").Value = ""
                 Parametr.CurrentRow.Cells("Data").Value = ""
@@ -257,11 +256,11 @@ Partial Public Class Konfiguracja
         ' reset it to "nic".
         If Polecenie = "dodaj linie" Then
             If Len(Nazwa_urzadzenia.Text) = 0 Then
-                MsgBox("Proszę wpisać nazwę linii.", 16, "Zalvanix")
+                MsgBox("Proszę wpisać nazwę linii.", MsgBoxStyle.Critical, "Zalvanix")
                 Exit Sub
             End If
             If Len(KodIP.Text) = 0 Then
-                MsgBox("Proszę wpisać Adres IP", 16, "Zalvanix")
+                MsgBox("Proszę wpisać Adres IP", MsgBoxStyle.Critical, "Zalvanix")
                 Exit Sub
             End If
             Dim objConnection As New ADODB.Connection
@@ -271,7 +270,7 @@ Partial Public Class Konfiguracja
             Tresc_zapytania = "SELECT * FROM gate ORDER By Lp"
             objRecordSet = New ADODB.Recordset
             objRecordSet.ActiveConnection = objConnection
-            objRecordSet.Open(Tresc_zapytania, objConnection, 3, 3)
+            objRecordSet.Open(Tresc_zapytania, objConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             Dim Nowy_numer As String
             Nowy_numer = "0"
             ' New Num is the Num of the last row by Lp plus 1, or 0 for an empty table. For
@@ -296,7 +295,7 @@ Partial Public Class Konfiguracja
             Dodawanie_linii_do_pliku_zaloga()
         Else
             ' After a clock set or an IP change Ktora is 999, so a row must be read again first.
-            If (Ktora >= 0 And Ktora <= 250) = False Then MsgBox("Proszę wskazać linie", 16, "Zalvanix") : Exit Sub
+            If (Ktora >= 0 And Ktora <= 250) = False Then MsgBox("Proszę wskazać linie", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
             Tasma.Maximum = 10
             Tasma.Value = 0
@@ -319,7 +318,7 @@ Partial Public Class Konfiguracja
                 Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 objRecordSet = New ADODB.Recordset
                 objRecordSet.ActiveConnection = objConnection
-                objRecordSet.Open(Tresc_zapytania, objConnection, 3, 3)
+                objRecordSet.Open(Tresc_zapytania, objConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 objRecordSet.Fields("Transmisja").Value = "LAN"
                 objRecordSet.Fields("Adres").Value = KodIP.Text
                 objRecordSet.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
@@ -396,7 +395,7 @@ Partial Public Class Konfiguracja
                 Tresc_zapytania = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 objRecordSet = New ADODB.Recordset
                 objRecordSet.ActiveConnection = objConnection
-                objRecordSet.Open(Tresc_zapytania, objConnection, 3, 3)
+                objRecordSet.Open(Tresc_zapytania, objConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 objRecordSet.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
                 objRecordSet.Update()
                 objRecordSet.Close()
@@ -433,10 +432,9 @@ Partial Public Class Konfiguracja
         FrameKD4.Visible = False
         Dim Ktora As Integer
         Ktora = 0
-        ' Buttons value 1 is OK/Cancel, and OK returns 1. This local Ktora shadows the field, so
-        ' the selected controller stays set.
-        Ktora = MsgBox("Czy chcesz usunąc ostatnią linię", 1, "Zalvanix")
-        If Ktora = 1 Then
+        ' This local Ktora shadows the field, so the selected controller stays set.
+        Ktora = MsgBox("Czy chcesz usunąc ostatnią linię", MsgBoxStyle.OkCancel, "Zalvanix")
+        If Ktora = MsgBoxResult.Ok Then
             Dim objConnection As New ADODB.Connection
             Dim objRecordSet As ADODB.Recordset
             objConnection.Open(string_bazy)
@@ -444,7 +442,7 @@ Partial Public Class Konfiguracja
             Tresc_zapytania = "SELECT * FROM gate ORDER By Lp"
             objRecordSet = New ADODB.Recordset
             objRecordSet.ActiveConnection = objConnection
-            objRecordSet.Open(Tresc_zapytania, objConnection, 3, 3)
+            objRecordSet.Open(Tresc_zapytania, objConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             ' Deletes the last row by Lp, whatever row is selected in the grid.
             objRecordSet.MoveLast()
             objRecordSet.Delete()
@@ -460,7 +458,7 @@ Partial Public Class Konfiguracja
         ' Needs a row read by Parametr_Click. The value 999 means no row.
         If (Ktora >= 0 And Ktora <= 250) = True Then
         Else
-            MsgBox("Proszę wskazać linie", 16, "Zalvanix")
+            MsgBox("Proszę wskazać linie", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
 

@@ -11,9 +11,9 @@ Partial Public Class Konfiguracja
 	Private Sub Klawisz_Koniec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Koniec.Click
 		On Error Resume Next
 		' These restore the standard system window and button-face colours.
-		KodIP.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		Nazwa_urzadzenia.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
-		Klawisz_Zapisz.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+		KodIP.BackColor = System.Drawing.SystemColors.Window
+		Nazwa_urzadzenia.BackColor = System.Drawing.SystemColors.Window
+		Klawisz_Zapisz.BackColor = System.Drawing.SystemColors.Control
 		Me.Close()
 	End Sub
 	

@@ -85,7 +85,7 @@ Partial Public Class Konfiguracja
             ' The MsgBoxResult is stored as its number, so "2" means Cancel; cancelling jumps past
             ' the send and the database update but still resets Ktora.
             Prog_Wcisniety = MsgBox("Czy zwora na płytce jest w pozycji PROG ?", MsgBoxStyle.OkCancel, "Zalvanix")
-            If Prog_Wcisniety = "2" Then
+            If Prog_Wcisniety = MsgBoxResult.Cancel Then
                 GoTo Jezeli_albo_anuluj
             End If
             Dim Podane_IP_1 As String = ""

@@ -165,10 +165,10 @@ Public Class Start
         patrz_czy_ok = Pole_ADO.State
 
         Pole_ADO.Close()
-        If patrz_czy_ok = 0 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
 
             MsgBox("Brak dostępu do bazy danych", vbCritical, "Zalvanix")
-            rekord = MsgBox("Program nie może odnaleźć pliku bazy danych" + Chr(13) + Chr(10) + "Czy chcesz otworzyć nową bazę?", MsgBoxStyle.YesNo, "Zalvanix")
+            rekord = MsgBox("Program nie może odnaleźć pliku bazy danych" + vbCrLf + "Czy chcesz otworzyć nową bazę?", MsgBoxStyle.YesNo, "Zalvanix")
             If rekord = MsgBoxResult.Yes Then
                 If My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                     FileCopy(My.Computer.FileSystem.CurrentDirectory + "\Wz.mdb", FolderPlikow + "\zalvanix.mdb")
@@ -192,29 +192,29 @@ Public Class Start
 
         ado_recordsetXX.ActiveConnection = Pole_ADO
 
-        ado_recordsetXX.Open("gate", Pole_ADO, 2, 3)
+        ado_recordsetXX.Open("gate", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         patrz_czy_ok = ado_recordsetXX.State
 
         'tworzenie tabeli gate "Bramy"
         '-----------------------------------dodawanie nowego pola KameraIP---------------------------------
-        If patrz_czy_ok = 1 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateOpen Then
             Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("KameraIP").Name)
             If Sprawdz_czy_pole_istnieje <> "KameraIP" Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE gate ADD KameraIP NVarChar(20) NULL")
-                ado_recordsetXX.Open("gate", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("gate", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
             '-----------------------------------dodawanie nowego pola KameraTyp---------------------------------
             Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("KameraTyp").Name)
             If Sprawdz_czy_pole_istnieje <> "KameraTyp" Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE gate ADD KameraTyp NVarChar(3) NULL")
-                ado_recordsetXX.Open("gate", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("gate", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
             '-----------------------------------tu kończy się dodawanie dwóch nowych pól-------------------------------------------
         End If
         ado_recordsetXX.Close()
-        If patrz_czy_ok = 0 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli gate - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo oo5
@@ -256,66 +256,66 @@ Public Class Start
 
         ado_recordsetXX.ActiveConnection = Pole_ADO
 
-        ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+        ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         patrz_czy_ok = ado_recordsetXX.State
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Rez1").Name)
         If Sprawdz_czy_pole_istnieje = "Rez1" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info DROP COLUMN Rez1")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         ''''''''''''dodawanie nowego pola CzytaProgram
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("CzytaProgram").Name)
         If Sprawdz_czy_pole_istnieje <> "CzytaProgram" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD CzytaProgram NVarChar(3) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         ''''''''''''dodawanie nowego pola Opis w tabeli info
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Opis").Name)
         If Sprawdz_czy_pole_istnieje <> "Opis" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD Opis NVarChar(50) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Opis_A").Name)
         If Sprawdz_czy_pole_istnieje <> "Opis_A" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD Opis_A NVarChar(50) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Opis_B").Name)
         If Sprawdz_czy_pole_istnieje <> "Opis_B" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD Opis_B NVarChar(50) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Opis_C").Name)
         If Sprawdz_czy_pole_istnieje <> "Opis_C" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD Opis_C NVarChar(50) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Opis_D").Name)
         If Sprawdz_czy_pole_istnieje <> "Opis_D" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD Opis_D NVarChar(50) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Opis_E").Name)
         If Sprawdz_czy_pole_istnieje <> "Opis_E" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD Opis_E NVarChar(50) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Opis_F").Name)
         If Sprawdz_czy_pole_istnieje <> "Opis_F" Then
             ado_recordsetXX.Close()
             Pole_ADO.Execute("ALTER TABLE info ADD Opis_F NVarChar(50) NULL")
-            ado_recordsetXX.Open("info", Pole_ADO, 2, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         End If
         ado_recordsetXX.Close()
-        If patrz_czy_ok = 0 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
             Dim AddNew1_Info_XSQL As Object
             AddNew1_Info_XSQL = "CREATE TABLE info" +
                                                                 "(Lp int IDENTITY," +
@@ -332,7 +332,7 @@ Public Class Start
                                                                 "Opis_F NVarChar(50) NULL)"
             Pole_ADO.Execute(AddNew1_Info_XSQL)
             Sleep(100)
-            ado_recordsetXX.Open("info", Pole_ADO, 3, 3)
+            ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
             ado_recordsetXX.AddNew()
             ado_recordsetXX.Update()
             ado_recordsetXX.Close()
@@ -342,30 +342,30 @@ Public Class Start
         ado_recordsetXX = New Recordset
         ado_recordsetXX.ActiveConnection = Pole_ADO
 
-        ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
+        ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         patrz_czy_ok = ado_recordsetXX.State
-        If ado_recordsetXX.State = 1 Then
+        If ado_recordsetXX.State = ObjectStateEnum.adStateOpen Then
             If ado_recordsetXX.Fields.Item("NumKarty").DefinedSize <> 14 Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ALTER COLUMN NumKarty NVarChar(14)")
-                ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
             If ado_recordsetXX.Fields.Item("PopKarta").DefinedSize <> 14 Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ALTER COLUMN PopKarta NVarChar(14)")
-                ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
             If ado_recordsetXX.Fields.Item("PinKarta").DefinedSize <> 14 Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ALTER COLUMN PinKarta NVarChar(14)")
-                ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
             '=====================================================================================================
             Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Uwagi").Name)
             If Sprawdz_czy_pole_istnieje <> "Uwagi" Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ADD Uwagi NVarChar(50) NULL")
-                ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
             '====================================================================================================
 
@@ -373,8 +373,8 @@ Public Class Start
             If Sprawdz_czy_pole_istnieje <> "KD" Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ADD KD NVarChar(3) NULL")
-                ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
-                Do While ado_recordsetXX.State = 1 AndAlso Not ado_recordsetXX.EOF
+                ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                Do While ado_recordsetXX.State = ObjectStateEnum.adStateOpen AndAlso Not ado_recordsetXX.EOF
                     ado_recordsetXX.Fields.Item("KD").Value = "tak"
                     ado_recordsetXX.Update()
                     ado_recordsetXX.MoveNext()
@@ -385,8 +385,8 @@ Public Class Start
             If Sprawdz_czy_pole_istnieje <> "RCP" Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ADD RCP NVarChar(3) NULL")
-                ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
-                Do While ado_recordsetXX.State = 1 AndAlso Not ado_recordsetXX.EOF
+                ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                Do While ado_recordsetXX.State = ObjectStateEnum.adStateOpen AndAlso Not ado_recordsetXX.EOF
                     ado_recordsetXX.Fields.Item("RCP").Value = "nie"
                     ado_recordsetXX.Update()
                     ado_recordsetXX.MoveNext()
@@ -397,8 +397,8 @@ Public Class Start
             If Sprawdz_czy_pole_istnieje <> "Przepustki" Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE zaloga ADD Przepustki NVarChar(3) NULL")
-                ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
-                Do While ado_recordsetXX.State = 1 AndAlso Not ado_recordsetXX.EOF()
+                ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                Do While ado_recordsetXX.State = ObjectStateEnum.adStateOpen AndAlso Not ado_recordsetXX.EOF()
                     ado_recordsetXX.Fields.Item("Przepustki").Value = "nie"
                     ado_recordsetXX.Update()
                     ado_recordsetXX.MoveNext()
@@ -415,7 +415,7 @@ Public Class Start
             ado_recordsetX_Gate = New Recordset
             ado_recordsetX_Gate.ActiveConnection = Pole_ADO
 
-            ado_recordsetX_Gate.Open(sqlX_gate, Pole_ADO, 3, 3)
+            ado_recordsetX_Gate.Open(sqlX_gate, Pole_ADO, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
 
 
             ado_recordsetX_Gate.MoveLast()
@@ -428,12 +428,12 @@ Public Class Start
                 If nazwa_linii <> "L" & linia Then
                     ado_recordsetXX.Close()
                     Pole_ADO.Execute("ALTER TABLE zaloga ADD L" & linia & " NVarChar(8) NULL")
-                    ado_recordsetXX.Open("zaloga", Pole_ADO, 2, 3)
+                    ado_recordsetXX.Open("zaloga", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 End If
             Next
         End If
         ado_recordsetXX.Close()
-        If patrz_czy_ok = 0 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
             'tabela zaloga
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli zaloga - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
@@ -485,24 +485,24 @@ Public Class Start
         ado_recordsetXX = New Recordset
         ado_recordsetXX.ActiveConnection = Pole_ADO
 
-        ado_recordsetXX.Open("raport", Pole_ADO, 2, 3)
+        ado_recordsetXX.Open("raport", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         patrz_czy_ok = ado_recordsetXX.State
-        If ado_recordsetXX.State = 1 Then
+        If ado_recordsetXX.State = ObjectStateEnum.adStateOpen Then
             Sprawdz_czy_pole_istnieje = (ado_recordsetXX.Fields.Item("Lp").Name)
             If Sprawdz_czy_pole_istnieje <> "Lp" Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE raport ADD Lp int IDENTITY")
-                ado_recordsetXX.Open("raport", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("raport", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
             If ado_recordsetXX.Fields.Item("NrKarty").DefinedSize = 8 Then
                 ado_recordsetXX.Close()
                 Pole_ADO.Execute("ALTER TABLE raport ALTER COLUMN NrKarty NVarChar(14)")
-                ado_recordsetXX.Open("raport", Pole_ADO, 2, 3)
+                ado_recordsetXX.Open("raport", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             End If
         End If
         ado_recordsetXX.Close()
 
-        If patrz_czy_ok = 0 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
             'tabela raport
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli raport - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
@@ -525,11 +525,11 @@ Public Class Start
         ado_recordsetXX = New Recordset
         ado_recordsetXX.ActiveConnection = Pole_ADO
 
-        ado_recordsetXX.Open("dzial", Pole_ADO, 2, 3)
+        ado_recordsetXX.Open("dzial", Pole_ADO, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         patrz_czy_ok = ado_recordsetXX.State
 
         ado_recordsetXX.Close()
-        If patrz_czy_ok = 0 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
 
             CmdStr = "CREATE TABLE dzial " + _
                                            "(Lp int IDENTITY," + _
@@ -541,13 +541,13 @@ Public Class Start
         ado_recordsetXX = New Recordset
         ado_recordsetXX.ActiveConnection = Pole_ADO
 
-        ado_recordsetXX.Open("foto", Pole_ADO, 3, 3)
+        ado_recordsetXX.Open("foto", Pole_ADO, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         patrz_czy_ok = ado_recordsetXX.State
 
         ado_recordsetXX.Close()
 
         'tabela foto 
-        If patrz_czy_ok = 0 Then
+        If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli foto - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo oo5
@@ -565,7 +565,7 @@ Public Class Start
                                        "Tekst NVarChar(50) NULL)"
             Pole_ADO.Execute(CmdStr)
             Sleep(300)
-            ado_recordsetXX.Open("foto", Pole_ADO, 3, 3)
+            ado_recordsetXX.Open("foto", Pole_ADO, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
             ado_recordsetXX.AddNew()
             ado_recordsetXX.Fields.Item("Num").Value = "0"
             ado_recordsetXX.Fields.Item("Stan").Value = "1"

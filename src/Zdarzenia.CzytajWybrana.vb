@@ -10,7 +10,7 @@ Partial Public Class Zdarzenia
         Blad_Odczytu_Danych = "nie"
         If (Ktora >= 0 And Ktora <= 250) Then
         Else
-            MsgBox("Proszę wskazać linie", 16, "Zalvanix") : Exit Sub
+            MsgBox("Proszę wskazać linie", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         End If
 
         Dim sTmpPlik As String = Zmienne_publiczne.FolderPlikow & "\tmp.txt"

@@ -219,7 +219,7 @@ Partial Public Class Zdarzenia
         adoRs = New Recordset
         adoRs.ActiveConnection = adoc
         adoRs.Open(adoSQL, adoc, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        While adoRs.State = 1 AndAlso adoRs.EOF = False
+        While adoRs.State = ObjectStateEnum.adStateOpen AndAlso adoRs.EOF = False
             ' Only a Status of exactly "B" gives the row its third cell; any other value, empty
             ' included, adds just Num and Nazwa.
             If "A" & adoRs.Fields("Status").Value = "AB" Then

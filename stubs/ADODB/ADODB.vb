@@ -7,11 +7,17 @@ Imports NPOI.SS.UserModel
 
 Public Enum CursorTypeEnum
     adOpenForwardOnly = 0
+    adOpenDynamic = 2
     adOpenStatic = 3
 End Enum
 
 Public Enum LockTypeEnum
     adLockOptimistic = 3
+End Enum
+
+Public Enum ObjectStateEnum
+    adStateClosed = 0
+    adStateOpen = 1
 End Enum
 
 Public Class Connection
