@@ -13,71 +13,71 @@ Partial Public Class Karty
             Bajt = "0" & Bajt
         End If
 
-        If Mid(Bajt, 1, 1) = CStr("0") Then
+        If Mid(Bajt, 1, 1) = "0" Then
             Przeksztalcenie_Hex_na_Bity = "0000"
-        ElseIf Mid(Bajt, 1, 1) = CStr("1") Then
+        ElseIf Mid(Bajt, 1, 1) = "1" Then
             Przeksztalcenie_Hex_na_Bity = "0001"
-        ElseIf Mid(Bajt, 1, 1) = CStr("2") Then
+        ElseIf Mid(Bajt, 1, 1) = "2" Then
             Przeksztalcenie_Hex_na_Bity = "0010"
-        ElseIf Mid(Bajt, 1, 1) = CStr("3") Then
+        ElseIf Mid(Bajt, 1, 1) = "3" Then
             Przeksztalcenie_Hex_na_Bity = "0011"
-        ElseIf Mid(Bajt, 1, 1) = CStr("4") Then
+        ElseIf Mid(Bajt, 1, 1) = "4" Then
             Przeksztalcenie_Hex_na_Bity = "0100"
-        ElseIf Mid(Bajt, 1, 1) = CStr("5") Then
+        ElseIf Mid(Bajt, 1, 1) = "5" Then
             Przeksztalcenie_Hex_na_Bity = "0101"
-        ElseIf Mid(Bajt, 1, 1) = CStr("6") Then
+        ElseIf Mid(Bajt, 1, 1) = "6" Then
             Przeksztalcenie_Hex_na_Bity = "0110"
-        ElseIf Mid(Bajt, 1, 1) = CStr("7") Then
+        ElseIf Mid(Bajt, 1, 1) = "7" Then
             Przeksztalcenie_Hex_na_Bity = "0111"
-        ElseIf Mid(Bajt, 1, 1) = CStr("8") Then
+        ElseIf Mid(Bajt, 1, 1) = "8" Then
             Przeksztalcenie_Hex_na_Bity = "1000"
-        ElseIf Mid(Bajt, 1, 1) = CStr("9") Then
+        ElseIf Mid(Bajt, 1, 1) = "9" Then
             Przeksztalcenie_Hex_na_Bity = "1001"
-        ElseIf Mid(Bajt, 1, 1) = CStr("A") Then
+        ElseIf Mid(Bajt, 1, 1) = "A" Then
             Przeksztalcenie_Hex_na_Bity = "1010"
-        ElseIf Mid(Bajt, 1, 1) = CStr("B") Then
+        ElseIf Mid(Bajt, 1, 1) = "B" Then
             Przeksztalcenie_Hex_na_Bity = "1011"
-        ElseIf Mid(Bajt, 1, 1) = CStr("C") Then
+        ElseIf Mid(Bajt, 1, 1) = "C" Then
             Przeksztalcenie_Hex_na_Bity = "1100"
-        ElseIf Mid(Bajt, 1, 1) = CStr("D") Then
+        ElseIf Mid(Bajt, 1, 1) = "D" Then
             Przeksztalcenie_Hex_na_Bity = "1101"
-        ElseIf Mid(Bajt, 1, 1) = CStr("E") Then
+        ElseIf Mid(Bajt, 1, 1) = "E" Then
             Przeksztalcenie_Hex_na_Bity = "1110"
-        ElseIf Mid(Bajt, 1, 1) = CStr("F") Then
+        ElseIf Mid(Bajt, 1, 1) = "F" Then
             Przeksztalcenie_Hex_na_Bity = "1111"
         End If
 
-        If Mid(Bajt, 2, 1) = CStr("0") Then
+        If Mid(Bajt, 2, 1) = "0" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0000"
-        ElseIf Mid(Bajt, 2, 1) = CStr("1") Then
+        ElseIf Mid(Bajt, 2, 1) = "1" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0001"
-        ElseIf Mid(Bajt, 2, 1) = CStr("2") Then
+        ElseIf Mid(Bajt, 2, 1) = "2" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0010"
-        ElseIf Mid(Bajt, 2, 1) = CStr("3") Then
+        ElseIf Mid(Bajt, 2, 1) = "3" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0011"
-        ElseIf Mid(Bajt, 2, 1) = CStr("4") Then
+        ElseIf Mid(Bajt, 2, 1) = "4" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0100"
-        ElseIf Mid(Bajt, 2, 1) = CStr("5") Then
+        ElseIf Mid(Bajt, 2, 1) = "5" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0101"
-        ElseIf Mid(Bajt, 2, 1) = CStr("6") Then
+        ElseIf Mid(Bajt, 2, 1) = "6" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0110"
-        ElseIf Mid(Bajt, 2, 1) = CStr("7") Then
+        ElseIf Mid(Bajt, 2, 1) = "7" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "0111"
-        ElseIf Mid(Bajt, 2, 1) = CStr("8") Then
+        ElseIf Mid(Bajt, 2, 1) = "8" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1000"
-        ElseIf Mid(Bajt, 2, 1) = CStr("9") Then
+        ElseIf Mid(Bajt, 2, 1) = "9" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1001"
-        ElseIf Mid(Bajt, 2, 1) = CStr("A") Then
+        ElseIf Mid(Bajt, 2, 1) = "A" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1010"
-        ElseIf Mid(Bajt, 2, 1) = CStr("B") Then
+        ElseIf Mid(Bajt, 2, 1) = "B" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1011"
-        ElseIf Mid(Bajt, 2, 1) = CStr("C") Then
+        ElseIf Mid(Bajt, 2, 1) = "C" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1100"
-        ElseIf Mid(Bajt, 2, 1) = CStr("D") Then
+        ElseIf Mid(Bajt, 2, 1) = "D" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1101"
-        ElseIf Mid(Bajt, 2, 1) = CStr("E") Then
+        ElseIf Mid(Bajt, 2, 1) = "E" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1110"
-        ElseIf Mid(Bajt, 2, 1) = CStr("F") Then
+        ElseIf Mid(Bajt, 2, 1) = "F" Then
             Przeksztalcenie_Hex_na_Bity = Przeksztalcenie_Hex_na_Bity + "1111"
         End If
 
@@ -99,33 +99,33 @@ Partial Public Class Karty
         ' gives 0.
         If Len(Znak) > 1 Then
             D_STR = Mid(Znak, 1, 1)
-            If D_STR = CStr("A") Then
+            If D_STR = "A" Then
                 D_STR = 10
-            ElseIf D_STR = CStr("B") Then
+            ElseIf D_STR = "B" Then
                 D_STR = 11
-            ElseIf D_STR = CStr("C") Then
+            ElseIf D_STR = "C" Then
                 D_STR = 12
-            ElseIf D_STR = CStr("D") Then
+            ElseIf D_STR = "D" Then
                 D_STR = 13
-            ElseIf D_STR = CStr("E") Then
+            ElseIf D_STR = "E" Then
                 D_STR = 14
-            ElseIf D_STR = CStr("F") Then
+            ElseIf D_STR = "F" Then
                 D_STR = 15
             End If
 
             D_A = D_STR
             D_STR = Mid(Znak, 2, 1)
-            If D_STR = CStr("A") Then
+            If D_STR = "A" Then
                 D_STR = 10
-            ElseIf D_STR = CStr("B") Then
+            ElseIf D_STR = "B" Then
                 D_STR = 11
-            ElseIf D_STR = CStr("C") Then
+            ElseIf D_STR = "C" Then
                 D_STR = 12
-            ElseIf D_STR = CStr("D") Then
+            ElseIf D_STR = "D" Then
                 D_STR = 13
-            ElseIf D_STR = CStr("E") Then
+            ElseIf D_STR = "E" Then
                 D_STR = 14
-            ElseIf D_STR = CStr("F") Then
+            ElseIf D_STR = "F" Then
                 D_STR = 15
             End If
 
@@ -137,17 +137,17 @@ Partial Public Class Karty
             D_STR = Znak
 
 
-            If D_STR = CStr("A") Then
+            If D_STR = "A" Then
                 D_STR = 10
-            ElseIf D_STR = CStr("B") Then
+            ElseIf D_STR = "B" Then
                 D_STR = 11
-            ElseIf D_STR = CStr("C") Then
+            ElseIf D_STR = "C" Then
                 D_STR = 12
-            ElseIf D_STR = CStr("D") Then
+            ElseIf D_STR = "D" Then
                 D_STR = 13
-            ElseIf D_STR = CStr("E") Then
+            ElseIf D_STR = "E" Then
                 D_STR = 14
-            ElseIf D_STR = CStr("F") Then
+            ElseIf D_STR = "F" Then
                 D_STR = 15
             End If
 
@@ -169,7 +169,7 @@ Partial Public Class Karty
         ilosc = Len(Znak)
         For D_ILOSC As Integer = 1 To ilosc
             JedenZnak = Mid(Znak, D_ILOSC, 1)
-            If JedenZnak = CChar("0") Or JedenZnak = CChar("1") Or JedenZnak = CChar("2") Or JedenZnak = CChar("3") Or JedenZnak = CChar("4") Or JedenZnak = CChar("5") Or JedenZnak = CChar("6") Or JedenZnak = CChar("7") Or JedenZnak = CChar("8") Or JedenZnak = CChar("9") Then
+            If JedenZnak = "0" Or JedenZnak = "1" Or JedenZnak = "2" Or JedenZnak = "3" Or JedenZnak = "4" Or JedenZnak = "5" Or JedenZnak = "6" Or JedenZnak = "7" Or JedenZnak = "8" Or JedenZnak = "9" Then
                 STR_Popraw = STR_Popraw & JedenZnak
             End If
         Next

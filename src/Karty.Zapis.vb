@@ -224,7 +224,6 @@ Partial Public Class Karty
         edycjaKod.Visible = True
 
         'Wyłączenie edycji ramki
-Dalej:
         Ramka_edycja.BackColor = SystemColors.Control
         edycjaNazwisko.ReadOnly = True
         edycjaImie.ReadOnly = True
@@ -375,7 +374,6 @@ Dalej:
     Private Sub Rozszyfruj()
 
         On Error Resume Next
-Definicje:
         Dim Spr As String
         Spr = 0
         Dana = 0
@@ -388,7 +386,7 @@ Definicje:
         If Len(Spr) < 2 Then Spr = "0" & Spr
         bit_1 = Mid(Spr, 1, 1)
         Dana = bit_1
-Motyw:  Call HexNaBajt()
+        Call HexNaBajt()
         bit_1 = Odpow
         Odpow = "0000"
         Dana = 0

@@ -347,7 +347,6 @@ Partial Public Class Konfiguracja
         Column1 = "L" & Parametr.Rows.Item(Parametr.RowCount - 1).Cells(0).Value
 
         Dim cnn As ADODB.Connection = New ADODB.Connection
-        cnn = New ADODB.Connection
         cnn.Open(string_bazy)
 
         Dim zapytanie As String = "ALTER TABLE zaloga ADD " & Column1 & " NVarChar(8) NULL"
@@ -377,7 +376,7 @@ Partial Public Class Konfiguracja
 
         ' Text comparison: a row dated on the chosen day itself is kept when [Data] starts with
         ' that yyyymmdd.
-        Dim zapytanie As String = "SELECT * FROM raport WHERE [Data] < '" & CStr(DataDo) & "' ORDER By Lp"
+        Dim zapytanie As String = "SELECT * FROM raport WHERE [Data] < '" & DataDo & "' ORDER By Lp"
 
         Dim cnn As ADODB.Connection = New ADODB.Connection
         cnn.Open(string_bazy)

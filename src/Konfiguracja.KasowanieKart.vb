@@ -19,9 +19,9 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         Dim Dane As Byte()
         ' Five sends in all: this one plus four retries counted down from 4.
-        Dim Proby As Integer = CInt("4")
+        Dim Proby As Integer = 4
         Tasma.Maximum = 4
-        Tasma.Value = CInt("0")
+        Tasma.Value = 0
         Do
             Od1 = 0
             Od2 = 0
@@ -69,7 +69,7 @@ Partial Public Class Konfiguracja
             Dim B2 As String = "BB"
             Dim B20, B21, B22, B23, B24, B25 As String
             Dim B3 As String = "55"
-            Dim B4 As String = CStr(Dec_Hex(Ktora))
+            Dim B4 As String = Dec_Hex(Ktora)
             Dim B5 As String = "00"
             Dim B6 As String = "00"
             Dim B7 As String = "00"
@@ -96,18 +96,18 @@ Partial Public Class Konfiguracja
             ' the end builds its input the same way.
             LiczbaCCITTdoPoliczenia = B1 & B2 & B3 & B4 & B5 & B6 & B7 & B8 & B9 & B10 & B11 & B12 & B13 & B14 & B15 & B16 & B17 & B18 & B19 & B20 & B21 & B22 & B23 & B24 & B25
             LICZENIE_CCITT_ZALVANIX()
-            B24 = CStr(Dec_Hex(CRC_H))
-            B25 = CStr(Dec_Hex(CRC_L))
+            B24 = Dec_Hex(CRC_H)
+            B25 = Dec_Hex(CRC_L)
             Me.Refresh()
             ' Chr and Encoding.Default both use the system ANSI code page, so on a single-byte
             ' code page each value 0–255 becomes exactly one byte.
-            Ramka = Chr(CInt(Hex_Dec(B1))) & Chr(CInt(Hex_Dec(B2))) & Chr(CInt(Hex_Dec(B3))) & Chr(CInt(Hex_Dec(B4))) & _
-                Chr(CInt(Hex_Dec(B5))) & Chr(CInt(Hex_Dec(B6))) & Chr(CInt(Hex_Dec(B7))) & Chr(CInt(Hex_Dec(B8))) & _
-                Chr(CInt(Hex_Dec(B9))) & Chr(CInt(Hex_Dec(B10))) & Chr(CInt(Hex_Dec(B11))) & Chr(CInt(Hex_Dec(B12))) & _
-                Chr(CInt(Hex_Dec(B13))) & Chr(CInt(Hex_Dec(B14))) & Chr(CInt(Hex_Dec(B15))) & Chr(CInt(Hex_Dec(B16))) & _
-                Chr(CInt(Hex_Dec(B17))) & Chr(CInt(Hex_Dec(B18))) & Chr(CInt(Hex_Dec(B19))) & Chr(CInt(Hex_Dec(B20))) & _
-                Chr(CInt(Hex_Dec(B21))) & Chr(CInt(Hex_Dec(B22))) & Chr(CInt(Hex_Dec(B23))) & Chr(CInt(Hex_Dec(B24))) & _
-                Chr(CInt(Hex_Dec(B25)))
+            Ramka = Chr(Hex_Dec(B1)) & Chr(Hex_Dec(B2)) & Chr(Hex_Dec(B3)) & Chr(Hex_Dec(B4)) & _
+                Chr(Hex_Dec(B5)) & Chr(Hex_Dec(B6)) & Chr(Hex_Dec(B7)) & Chr(Hex_Dec(B8)) & _
+                Chr(Hex_Dec(B9)) & Chr(Hex_Dec(B10)) & Chr(Hex_Dec(B11)) & Chr(Hex_Dec(B12)) & _
+                Chr(Hex_Dec(B13)) & Chr(Hex_Dec(B14)) & Chr(Hex_Dec(B15)) & Chr(Hex_Dec(B16)) & _
+                Chr(Hex_Dec(B17)) & Chr(Hex_Dec(B18)) & Chr(Hex_Dec(B19)) & Chr(Hex_Dec(B20)) & _
+                Chr(Hex_Dec(B21)) & Chr(Hex_Dec(B22)) & Chr(Hex_Dec(B23)) & Chr(Hex_Dec(B24)) & _
+                Chr(Hex_Dec(B25))
             Odbiorca = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
             ' The receive thread starts before Send so a fast reply is not missed.
             Watek = New Thread(AddressOf Receivedata)
@@ -115,8 +115,8 @@ Partial Public Class Konfiguracja
             Watek.Start()
             Dane = Encoding.Default.GetBytes(Ramka)
             Zmienne_publiczne.Client.Send(Dane, Dane.Length, Odbiorca)
-            CzasStart = CInt(DateAndTime.Timer)
-            ' CInt(Timer) rounds seconds-since-midnight, so the wait lasts roughly 1.5 to 2.5
+            CzasStart = DateAndTime.Timer
+            ' Storing Timer in the Integer CzasStart rounds seconds-since-midnight, so the wait lasts roughly 1.5 to 2.5
             ' seconds; DoEvents keeps the form painting meanwhile.
             While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 Application.DoEvents()
@@ -125,56 +125,56 @@ Partial Public Class Konfiguracja
                     ' Asc reads only the first character, so this tests that the reply starts with
                     ' 0xEB, as the request does.
                     If Hex(Asc(Mid(Przyszlo_LAN, 1, 2))) = "EB" Then
-                        Od1A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1))))
-                        Od2A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1))))
-                        Od3A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1))))
-                        Od4A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1))))
-                        Od5A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1))))
-                        Od6A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1))))
-                        Od7A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1))))
-                        Od8A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1))))
-                        Od9A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1))))
-                        Od10A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1))))
-                        Od11A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1))))
-                        Od12A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1))))
-                        Od13A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1))))
-                        Od14A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1))))
-                        Od15A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1))))
-                        Od16A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1))))
-                        Od17A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1))))
-                        Od18A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1))))
-                        Od19A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1))))
-                        Od20A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1))))
-                        Od21A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1))))
-                        Od22A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1))))
-                        Od23A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1))))
-                        Od24A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1))))
-                        Od25A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1))))
-                        Od1 = CInt(Hex_Dec(Od1A))
-                        Od2 = CInt(Hex_Dec(Od2A))
-                        Od3 = CInt(Hex_Dec(Od3A))
-                        Od4 = CInt(Hex_Dec(Od4A))
-                        Od5 = CInt(Hex_Dec(Od5A))
-                        Od6 = CInt(Hex_Dec(Od6A))
-                        Od7 = CInt(Hex_Dec(Od7A))
-                        Od8 = CInt(Hex_Dec(Od8A))
-                        Od9 = CInt(Hex_Dec(Od9A))
-                        Od10 = CInt(Hex_Dec(Od10A))
-                        Od11 = CInt(Hex_Dec(Od11A))
-                        Od12 = CInt(Hex_Dec(Od12A))
-                        Od13 = CInt(Hex_Dec(Od13A))
-                        Od14 = CInt(Hex_Dec(Od14A))
-                        Od15 = CInt(Hex_Dec(Od15A))
-                        Od16 = CInt(Hex_Dec(Od16A))
-                        Od17 = CInt(Hex_Dec(Od17A))
-                        Od18 = CInt(Hex_Dec(Od18A))
-                        Od19 = CInt(Hex_Dec(Od19A))
-                        Od20 = CInt(Hex_Dec(Od20A))
-                        Od21 = CInt(Hex_Dec(Od21A))
-                        Od22 = CInt(Hex_Dec(Od22A))
-                        Od23 = CInt(Hex_Dec(Od23A))
-                        Od24 = CInt(Hex_Dec(Od24A))
-                        Od25 = CInt(Hex_Dec(Od25A))
+                        Od1A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1)))
+                        Od2A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1)))
+                        Od3A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1)))
+                        Od4A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1)))
+                        Od5A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1)))
+                        Od6A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1)))
+                        Od7A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1)))
+                        Od8A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1)))
+                        Od9A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1)))
+                        Od10A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1)))
+                        Od11A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1)))
+                        Od12A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1)))
+                        Od13A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1)))
+                        Od14A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1)))
+                        Od15A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1)))
+                        Od16A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1)))
+                        Od17A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1)))
+                        Od18A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1)))
+                        Od19A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1)))
+                        Od20A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1)))
+                        Od21A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1)))
+                        Od22A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1)))
+                        Od23A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1)))
+                        Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
+                        Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
+                        Od1 = Hex_Dec(Od1A)
+                        Od2 = Hex_Dec(Od2A)
+                        Od3 = Hex_Dec(Od3A)
+                        Od4 = Hex_Dec(Od4A)
+                        Od5 = Hex_Dec(Od5A)
+                        Od6 = Hex_Dec(Od6A)
+                        Od7 = Hex_Dec(Od7A)
+                        Od8 = Hex_Dec(Od8A)
+                        Od9 = Hex_Dec(Od9A)
+                        Od10 = Hex_Dec(Od10A)
+                        Od11 = Hex_Dec(Od11A)
+                        Od12 = Hex_Dec(Od12A)
+                        Od13 = Hex_Dec(Od13A)
+                        Od14 = Hex_Dec(Od14A)
+                        Od15 = Hex_Dec(Od15A)
+                        Od16 = Hex_Dec(Od16A)
+                        Od17 = Hex_Dec(Od17A)
+                        Od18 = Hex_Dec(Od18A)
+                        Od19 = Hex_Dec(Od19A)
+                        Od20 = Hex_Dec(Od20A)
+                        Od21 = Hex_Dec(Od21A)
+                        Od22 = Hex_Dec(Od22A)
+                        Od23 = Hex_Dec(Od23A)
+                        Od24 = Hex_Dec(Od24A)
+                        Od25 = Hex_Dec(Od25A)
                         ' Bytes 24 and 25 are replaced by "0000", matching how the request CRC was
                         ' computed.
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"

@@ -130,8 +130,6 @@ Partial Public Class Konfiguracja
                 Parametr.CurrentRow.Cells("Data").Value = "20" & Od6A & "-" & Od7A & "-" & Od8A
                 Parametr.CurrentRow.Cells("Godzina").Value = Od9A & ":" & Od10A
                 Dim objRecordSet3 As ADODB.Recordset
-                Dim Tresc_zapytania3 As String
-                Tresc_zapytania3 = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
                 objRecordSet3 = New ADODB.Recordset
                 objRecordSet3.ActiveConnection = objConnection
                 objRecordSet3.Open(Tresc_zapytania, objConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)

@@ -11,9 +11,9 @@ Partial Class Konfiguracja
         Dim dane As Byte()
         ' Four retries after the first attempt, so the device is asked at most five times before
         ' the read error flag is set.
-        Ile_Razy_Powtorzyc_Odczyt = CInt("4")
+        Ile_Razy_Powtorzyc_Odczyt = 4
         Tasma.Maximum = 4
-        Tasma.Value = CInt("0")
+        Tasma.Value = 0
 ' Each retry restarts here, so the request and its checksum are rebuilt every time.
 moz:
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0 : Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0

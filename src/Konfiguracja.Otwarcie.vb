@@ -9,9 +9,7 @@ Partial Public Class Konfiguracja
     Private Sub Konfiguracja_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
 
-        Dim poczatek As Drawing.Point = New Drawing.Point(0, 0)
-
-        Me.Location = poczatek
+        Me.Location = New Drawing.Point(0, 0)
 
         ' Forces an immediate repaint so the window shows at its new place before the gate naming
         ' and the database work run.

@@ -15,8 +15,6 @@ Partial Public Class Konfiguracja
         Dim wysylka() As Byte
 
         Dim a As String
-        Dim Odebrano As Integer
-        Odebrano = "0"
         Tasma.Maximum = 3
         Tasma.Value = "0"
         Od1 = 0

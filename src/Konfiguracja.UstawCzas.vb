@@ -31,13 +31,13 @@ Partial Public Class Konfiguracja
 		Dim Sendbytes() As Byte
 		
 		'dozwolona liczba powtórzeń całkowita ile razy ma spróbować powtórzyć dane(zostanie poprzedzone wartością logiczną powodzenia)
-		i = CInt("4")
+		i = 4
 		Tasma.Maximum = 4
 		Tasma.Value = "0"
 		
 		Do
 			' Reply fields are cleared on every attempt, so a reply from an earlier attempt cannot
-			' pass the check at 281.
+			' pass the checksum test after the wait.
 			Od1 = 0
 			Od2 = 0
 			Od3 = 0
@@ -139,20 +139,20 @@ Partial Public Class Konfiguracja
 			Me.Refresh()
 			
 			Dim WyslanyTekst As String
-			' Chr here and Encoding.Default at 210 both use the system ANSI code page, so each
+			' Chr here and Encoding.Default below both use the system ANSI code page, so each
 			' field goes out as one byte.
-			WyslanyTekst = Chr(CInt(Hex_Dec(Wys1))) & Chr(CInt(Hex_Dec(Wys2))) & Chr(CInt(Hex_Dec(Wys3))) & Chr(CInt(Hex_Dec(Wys4))) & _
-				Chr(CInt(Hex_Dec(Wys5))) & Chr(CInt(Hex_Dec(Wys6))) & Chr(CInt(Hex_Dec(Wys7))) & Chr(CInt(Hex_Dec(Wys8))) & _
-				Chr(CInt(Hex_Dec(Wys9))) & Chr(CInt(Hex_Dec(Wys10))) & Chr(CInt(Hex_Dec(Wys11))) & Chr(CInt(Hex_Dec(Wys12))) & _
-				Chr(CInt(Hex_Dec(Wys13))) & Chr(CInt(Hex_Dec(Wys14))) & Chr(CInt(Hex_Dec(Wys15))) & Chr(CInt(Hex_Dec(Wys16))) & _
-				Chr(CInt(Hex_Dec(Wys17))) & Chr(CInt(Hex_Dec(Wys18))) & Chr(CInt(Hex_Dec(Wys19))) & Chr(CInt(Hex_Dec(Wys20))) & _
-				Chr(CInt(Hex_Dec(Wys21))) & Chr(CInt(Hex_Dec(Wys22))) & Chr(CInt(Hex_Dec(Wys23))) & Chr(CInt(Hex_Dec(Wys24))) & _
-				Chr(CInt(Hex_Dec(Wys25)))
+			WyslanyTekst = Chr(Hex_Dec(Wys1)) & Chr(Hex_Dec(Wys2)) & Chr(Hex_Dec(Wys3)) & Chr(Hex_Dec(Wys4)) & _
+				Chr(Hex_Dec(Wys5)) & Chr(Hex_Dec(Wys6)) & Chr(Hex_Dec(Wys7)) & Chr(Hex_Dec(Wys8)) & _
+				Chr(Hex_Dec(Wys9)) & Chr(Hex_Dec(Wys10)) & Chr(Hex_Dec(Wys11)) & Chr(Hex_Dec(Wys12)) & _
+				Chr(Hex_Dec(Wys13)) & Chr(Hex_Dec(Wys14)) & Chr(Hex_Dec(Wys15)) & Chr(Hex_Dec(Wys16)) & _
+				Chr(Hex_Dec(Wys17)) & Chr(Hex_Dec(Wys18)) & Chr(Hex_Dec(Wys19)) & Chr(Hex_Dec(Wys20)) & _
+				Chr(Hex_Dec(Wys21)) & Chr(Hex_Dec(Wys22)) & Chr(Hex_Dec(Wys23)) & Chr(Hex_Dec(Wys24)) & _
+				Chr(Hex_Dec(Wys25))
 			
 			'dane odesłane powrotnie z ESZ/ET jeśli wartość 0 to coś jest nie tak z odpowiedzią i po prostu trzeba spróbować pobrać te dane ponownie
 			Przyszlo_LAN = ""
 			' The device is addressed on port 1007, and the client is rebound to the same local
-			' port at 280.
+			' port after the wait.
 			NewTarget = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
 			' The listener starts before the send so that a fast reply is not missed.
 			ListenThread = New System.Threading.Thread(AddressOf Receivedata)
@@ -195,31 +195,31 @@ Partial Public Class Konfiguracja
 						Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
 						Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
 						
-						Od1 = CInt(Hex_Dec(Od1A))
-						Od2 = CInt(Hex_Dec(Od2A))
-						Od3 = CInt(Hex_Dec(Od3A))
-						Od4 = CInt(Hex_Dec(Od4A))
-						Od5 = CInt(Hex_Dec(Od5A))
-						Od6 = CInt(Hex_Dec(Od6A))
-						Od7 = CInt(Hex_Dec(Od7A))
-						Od8 = CInt(Hex_Dec(Od8A))
-						Od9 = CInt(Hex_Dec(Od9A))
-						Od10 = CInt(Hex_Dec(Od10A))
-						Od11 = CInt(Hex_Dec(Od11A))
-						Od12 = CInt(Hex_Dec(Od12A))
-						Od13 = CInt(Hex_Dec(Od13A))
-						Od14 = CInt(Hex_Dec(Od14A))
-						Od15 = CInt(Hex_Dec(Od15A))
-						Od16 = CInt(Hex_Dec(Od16A))
-						Od17 = CInt(Hex_Dec(Od17A))
-						Od18 = CInt(Hex_Dec(Od18A))
-						Od19 = CInt(Hex_Dec(Od19A))
-						Od20 = CInt(Hex_Dec(Od20A))
-						Od21 = CInt(Hex_Dec(Od21A))
-						Od22 = CInt(Hex_Dec(Od22A))
-						Od23 = CInt(Hex_Dec(Od23A))
-						Od24 = CInt(Hex_Dec(Od24A))
-						Od25 = CInt(Hex_Dec(Od25A))
+						Od1 = Hex_Dec(Od1A)
+						Od2 = Hex_Dec(Od2A)
+						Od3 = Hex_Dec(Od3A)
+						Od4 = Hex_Dec(Od4A)
+						Od5 = Hex_Dec(Od5A)
+						Od6 = Hex_Dec(Od6A)
+						Od7 = Hex_Dec(Od7A)
+						Od8 = Hex_Dec(Od8A)
+						Od9 = Hex_Dec(Od9A)
+						Od10 = Hex_Dec(Od10A)
+						Od11 = Hex_Dec(Od11A)
+						Od12 = Hex_Dec(Od12A)
+						Od13 = Hex_Dec(Od13A)
+						Od14 = Hex_Dec(Od14A)
+						Od15 = Hex_Dec(Od15A)
+						Od16 = Hex_Dec(Od16A)
+						Od17 = Hex_Dec(Od17A)
+						Od18 = Hex_Dec(Od18A)
+						Od19 = Hex_Dec(Od19A)
+						Od20 = Hex_Dec(Od20A)
+						Od21 = Hex_Dec(Od21A)
+						Od22 = Hex_Dec(Od22A)
+						Od23 = Hex_Dec(Od23A)
+						Od24 = Hex_Dec(Od24A)
+						Od25 = Hex_Dec(Od25A)
 						
 						' The reply's checksum is computed over its first 23 fields plus "0000",
 						' the same layout used for sending. This overwrites CRC_H and CRC_L with

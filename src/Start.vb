@@ -160,7 +160,6 @@ Public Class Start
         rekord = 0
         'sprawdz czy jest baza zalvanix.mdb
         Pole_ADO = New Connection
-        Pole_ADO = New Connection
         Pole_ADO.Open(string_bazy, "", "")
         patrz_czy_ok = Pole_ADO.State
 

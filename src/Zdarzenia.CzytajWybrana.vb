@@ -16,8 +16,7 @@ Partial Public Class Zdarzenia
         Dim sTmpPlik As String = Zmienne_publiczne.FolderPlikow & "\tmp.txt"
         Kill(sTmpPlik)
         Sleep(500)
-        Dim sXsTmpPlik As String = Zmienne_publiczne.FolderPlikow & "\tmp.txt"
-        If My.Computer.FileSystem.FileExists(sXsTmpPlik) Then
+        If My.Computer.FileSystem.FileExists(sTmpPlik) Then
             MsgBox("Nie został usunięty plik tymczasowy", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If

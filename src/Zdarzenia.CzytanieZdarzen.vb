@@ -20,15 +20,12 @@ Partial Public Class Zdarzenia
         Tasma.Value = 0
 
         Dim Linia As String
-        Dim Licznik As Short
         Dim A As Byte()
 
         Dim ReceiveThread As Threading.Thread
         Dim Iteracja As Short
 
         Iteracja = 0
-
-        Licznik = 10
 
         Blad_Odczytu_Danych = "nie"
 

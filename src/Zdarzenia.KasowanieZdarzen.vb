@@ -25,7 +25,6 @@ Partial Public Class Zdarzenia
         Tasma.Maximum = 4
         Tasma.Value = "0"
         While True
-100:
             Od1 = 0
             Od2 = 0
             Od3 = 0
@@ -90,7 +89,6 @@ Partial Public Class Zdarzenia
             Dim Dane12 As String = "00"
             Dim Dane13 As String = "00"
             Dim Dane14 As String = "00"
-150:
             Dim Licz_CRC_H As String = "00"
             Dim Licz_CRC_L As String = "00"
 
@@ -101,7 +99,6 @@ Partial Public Class Zdarzenia
             Licz_CRC_H = Dec_Hex(CRC_H)
             Licz_CRC_L = Dec_Hex(CRC_L)
             Refresh()
-200:
             ' Frame layout: 9 header bytes, 14 data bytes, 2 CRC bytes, 25 in all.
             Dim sendBytes As String = Chr(Hex_Dec(N1_0)) & Chr(Hex_Dec(N1_1)) & Chr(Hex_Dec(N1_2)) & Chr(Hex_Dec(N1_3)) & Chr(Hex_Dec(N1_4)) & Chr(Hex_Dec(N1_5)) & Chr(Hex_Dec(N1_6)) & Chr(Hex_Dec(N1_7)) & Chr(Hex_Dec(N1_8)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Dane13)) & Chr(Hex_Dec(Dane14)) & Chr(Hex_Dec(Licz_CRC_H)) & Chr(Hex_Dec(Licz_CRC_L))
             ipep = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
@@ -174,7 +171,6 @@ Partial Public Class Zdarzenia
                         Od23 = Hex_Dec(Od23A)
                         Od24 = Hex_Dec(Od24A)
                         Od25 = Hex_Dec(Od25A)
-250:
                         ' The last two bytes are replaced by "0000", just as the request's CRC
                         ' fields are still "00" when its CRC is computed.
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
@@ -266,7 +262,6 @@ Partial Public Class Zdarzenia
         Dim S14_2 As String
         Dim S15_2 As String
         Dim S16_2 As String
-100:
         S1_2 = Hex(S1)
         ' Each S value must be 0 to 255, since the string is read back two characters at a time;
         ' Hex(5) is "5", padded to "05", while a third digit would shift every later byte.
@@ -308,16 +303,13 @@ Partial Public Class Zdarzenia
         ' Two zero bytes are appended so every data bit passes through the whole 16-bit register:
         ' 16 values plus these make 36 hex characters, 18 bytes, 144 shifts.
         LiczbaCCITT = LiczbaCCITT & "0000"
-250:
         Licz_Dlugosc = Len(LiczbaCCITT)
         Licznik = 1
 300:
         calosc_2 = Mid(LiczbaCCITT, Licznik, 2)
         calosc_2 = Hex_Dec(calosc_2)
-350:
         Licz_JedenBajt = 8
         While Licz_JedenBajt > 0
-600:
             ' When the bit leaving CRC_H is set, XORing with 88h/10h before the shift and
             ' inverting the incoming data bit together equal shifting the data bit in and XORing
             ' the register with 1021h.

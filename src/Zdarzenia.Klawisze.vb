@@ -8,9 +8,6 @@ Partial Public Class Zdarzenia
         Me.Location = New System.Drawing.Point(0, 0)
         Me.Refresh()
 
-        ' Adding 100 and dropping the first digit pads to two digits: month 3 gives "103", then
-        ' "03", so the result is a yyyymmdd string.
-        Dim KiedyS As String = Today.Year & Mid(100% + Today.Month, 2) & Mid(100% + Today.Day, 2)
         ' "999" marks that no row is selected; the button handlers check it before touching the
         ' grid.
         Ktora = "999"
@@ -18,9 +15,6 @@ Partial Public Class Zdarzenia
         Wpisz_nazwy_bramek()
         Za_ile_odczyt = 0
         Me.Refresh()
-
-        Dim Dzien_a As Date = Date.Now
-        Dim KiedyB As String = Dzien_a.Year & Mid(Dzien_a.Month + 100%, 2, 2) & Mid(Dzien_a.Day + 100%, 2, 2)
 
     End Sub
 

@@ -87,11 +87,11 @@ Partial Public Class Zdarzenia
             Sekundy = Mid((Zegar.Second + 100), 2, 2)
             Minuty = Mid((Zegar.Minute + 100), 2, 2)
             Godziny = Mid((Zegar.Hour + 100), 2, 2)
-            Dzien_ty_Tygodnia = Mid((CInt(Zegar.DayOfWeek) + 100), 2, 2)
+            Dzien_ty_Tygodnia = Mid((Zegar.DayOfWeek + 100), 2, 2)
             Dzien = Mid((Zegar.Day + 100), 2, 2)
             Miesiac = Mid((Zegar.Month + 100), 2, 2)
             ' The last two digits of a four-digit year, e.g. 2024 gives "24".
-            Rok = Mid(CInt(Zegar.Year), 3, 2)
+            Rok = Mid(Zegar.Year, 3, 2)
 
 
             scc = "00"
@@ -148,8 +148,8 @@ Partial Public Class Zdarzenia
             Zmienne_publiczne.Client.Send(Wyslij, Wyslij.Length, Strona_Serwer)
 
 
-            ' Timer counts seconds, and CInt rounds it, so the wait lasts about 1.5 to 2.5 s.
-            CzasStart = CInt(DateAndTime.Timer)
+            ' Timer counts seconds, and the Integer CzasStart rounds it, so the wait lasts about 1.5 to 2.5 s.
+            CzasStart = DateAndTime.Timer
             Do Until CzasStart + 2 <= DateAndTime.Timer Or DateAndTime.Timer <= CzasStart - 1
                 Application.DoEvents()
 
