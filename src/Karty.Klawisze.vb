@@ -25,7 +25,7 @@ Partial Public Class Karty
             .Open(Sql, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             TypBR = .Fields("Typ").Value
             RodzajBR = .Fields("Par2").Value
-            If TypBR = "E6" Then                                                                        ' 1 - typ kontrolera
+            If TypBR = "E6" Then                                                                        ' typ kontrolera
                 Ramka_pomieszczenia.Visible = True
                 Pom_0.Text = .Fields("Ln0").Value
                 ' An empty line name hides its checkbox, so only rooms named in the gate row are
@@ -95,11 +95,11 @@ Partial Public Class Karty
         Dim Polaczenie As ADODB.Connection
         Dim Tabelka_uprawnienia As ADODB.Recordset
         Dim Tabelka_parametry As ADODB.Recordset
-        ' Sprawdzam wybór pracownika - 1 (linia w pom. Zaloga)
+        ' Sprawdzam wybór pracownika (linia w pom. Zaloga)
         If Autonumer > 0 And Autonumer <= 32000 Then Else MsgBox("Proszę wskazać osobę", vbCritical, "Zalvanix") : Exit Sub
-        ' Sprawdzam wybór przejścia - 2 (linia w pom. GATE)
+        ' Sprawdzam wybór przejścia (linia w pom. GATE)
         If Ktora >= 0 And Ktora <= 250 Then Else MsgBox("Proszę wskazać linię", vbCritical, "Zalvanix") : Exit Sub
-        ' Kodowanie współrzędnych wybranych przejść z Hex na Bity - 3
+        ' Kodowanie współrzędnych wybranych przejść z Hex na Bity
         KodPom_szyfruj_jako_Hex()
         ' The permission string is the fixed prefix "7F0024" plus the two hex digits in KodPom,
         ' e.g. KodPom "05" gives "7F002405"; the length check below relies on KodPom being exactly
@@ -133,14 +133,14 @@ Partial Public Class Karty
         End With
         Tabelka_parametry.Close()
         Polaczenie.Close()
-        ' obliczenie adresown - 5
+        ' obliczenie adresów
         AdrLO = (Autonumer - 1) Mod 256
         AdrHI = (Autonumer - 1) \ 256
-        If TypBR = "E6" Then Wpisz_na_adresie_LAN_X()                                                ' 1 - typ kontrolera
+        If TypBR = "E6" Then Wpisz_na_adresie_LAN_X()                                                ' typ kontrolera
         ' The progress bar is reset only after the controller exchange has returned.
         Tasma.Value = 0
         ' No message is shown at all unless Od2A equals "E6".
-        If Od2A = "E6" Then                                                                          ' 1 - (po wpisaniu) - przywrócenie karty z modułu "Wpisz_na_adresie" do analizy
+        If Od2A = "E6" Then                                                                          ' (po wpisaniu) - przywrócenie karty z modułu "Wpisz_na_adresie" do analizy
             ' An 8-character card is compared with four reply fields and a 14-character card with
             ' seven. In both cases the reply must also echo the sent permission string.
             If Od6A & Od7A & Od8A & Od9A = Karta And Od13A & Od14A & Od15A & Od16A = Uprawnienia Then
@@ -163,11 +163,11 @@ Partial Public Class Karty
         Dim Stan_co_karta, Stan_uprawnienia As String
         Dim Polaczenie As ADODB.Connection
         Dim Tabelka_parametry As ADODB.Recordset
-        ' Sprawdzam wybór pracownika - 2 (linia w pom. Zaloga)
+        ' Sprawdzam wybór pracownika (linia w pom. Zaloga)
         If Autonumer > 0 And Autonumer <= 32000 Then Else MsgBox("Proszę wskazać osobę", vbCritical, "Zalvanix") : Exit Sub
-        ' Sprawdzam wybór przejścia - 3 (linia w pom. GATE)
+        ' Sprawdzam wybór przejścia (linia w pom. GATE)
         If Ktora >= 0 And Ktora <= 250 Then Else MsgBox("Proszę wskazać linię", vbCritical, "Zalvanix") : Exit Sub
-        ' Waliduję istnienie takiego przejścia - 1 (linia w pom. GATE)
+        ' Waliduję istnienie takiego przejścia (linia w pom. GATE)
         Sql = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "'"
         Polaczenie = New ADODB.Connection : Polaczenie.Open(string_bazy)
         Tabelka_parametry = New ADODB.Recordset
@@ -191,20 +191,20 @@ Partial Public Class Karty
         KodPom_szyfruj_jako_Hex()
         Uprawnienia = "7F0024" & KodPom
         Karta = edycjaKarta.Text
-        ' obliczenie adresown - 11
+        ' obliczenie adresów
         AdrLO = (Autonumer - 1) Mod 256
         AdrHI = (Autonumer - 1) \ 256
         Co_na_adresie_LAN_X()                                                           ' Po odebraniu informacji modułem zwrotnym nadana jest wartość "Od13A" a cały adres "Od13A & Od14A & Od15A & Od16A"
         Tasma.Value = 0
         Stan_co_karta = ""
         Stan_uprawnienia = ""
-        If Od2A = "E6" Then                                                             ' 1 - przywrócenie karty z modułu "Co_na_adresie" do analizy
+        If Od2A = "E6" Then                                                             ' przywrócenie karty z modułu "Co_na_adresie" do analizy
             ' The length of the card typed in the edit box, not the reply, decides whether four or
             ' seven reply fields are shown as the card number.
-            If Len(Karta) = 8 Then                                                         ' 5 - długosc
+            If Len(Karta) = 8 Then                                                         ' długosc
                 ' Od16A is the last permission byte returned by the controller, so its bits use
                 ' the same room positions as when the checkboxes are filled.
-                Stan_co_karta = Przeksztalcenie_Hex_na_Bity(Od16A)                      ' 4-12 - przekształcenie kodu - pole wejściowe kod, pole wyni zapisany w dwójkowym systzemie zapisu.
+                Stan_co_karta = Przeksztalcenie_Hex_na_Bity(Od16A)                      ' przekształcenie kodu - pole wejściowe kod, pole wyni zapisany w dwójkowym systzemie zapisu.
                 If Pom_0.Visible = True Then
                     If Mid(Stan_co_karta, 8, 1) = 1 Then
                         Stan_uprawnienia = Stan_uprawnienia & Pom_0.Text & " - tak " & vbCr & vbLf
@@ -235,7 +235,7 @@ Partial Public Class Karty
                 End If
                 MsgBox("Zapisy w pamięci kontrolera" & vbCr & vbLf & vbCr & vbLf & "Karta:   " & Od6A & Od7A & Od8A & Od9A & vbCr & vbLf & vbCr & vbLf & "otwiera przejścia" & vbCr & vbLf & vbCr & vbLf & Stan_uprawnienia)
             Else
-                Stan_co_karta = Przeksztalcenie_Hex_na_Bity(Od16A)                      ' 4-12 - przekształcenie kodu - pole wejściowe kod, pole wyni zapisany w dwójkowym systzemie zapisu.
+                Stan_co_karta = Przeksztalcenie_Hex_na_Bity(Od16A)                      ' przekształcenie kodu - pole wejściowe kod, pole wyni zapisany w dwójkowym systzemie zapisu.
                 If Pom_0.Visible = True Then
                     If Mid(Stan_co_karta, 8, 1) = 1 Then
                         Stan_uprawnienia = Stan_uprawnienia & Pom_0.Text & " - tak " & vbCr & vbLf
@@ -265,7 +265,7 @@ Partial Public Class Karty
                     End If
                 End If
                 MsgBox("Zapisy w pamięci kontrolera" & vbCr & vbLf & vbCr & vbLf & "Karta:   " & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & vbCr & vbLf & vbCr & vbLf & "otwiera przejścia" & vbCr & vbLf & vbCr & vbLf & Stan_uprawnienia)
-            End If                                                                           ' 5 - długosc
+            End If                                                                           ' długosc
         End If
     End Sub
 
@@ -278,9 +278,9 @@ Partial Public Class Karty
         Dim Polaczenie As ADODB.Connection
         Dim Tabelka_uprawnienia As ADODB.Recordset
         Dim Tabelka_parametry As ADODB.Recordset
-        ' Sprawdzam wybór pracownika - 2 (linia w pom. Zaloga)
+        ' Sprawdzam wybór pracownika (linia w pom. Zaloga)
         If Autonumer > 0 And Autonumer <= 32000 Then Else MsgBox("Proszę wskazać osobę", vbCritical, "Zalvanix") : Exit Sub
-        ' Sprawdzam wybór przejścia - 3 (linia w pom. GATE)
+        ' Sprawdzam wybór przejścia (linia w pom. GATE)
         If Ktora >= 0 And Ktora <= 250 Then Else MsgBox("Proszę wskazać linię", vbCritical, "Zalvanix") : Exit Sub
         ' Cancel leaves both the database and the controller untouched.
         Zmienna_akceptacja_zmiany_hasla = MsgBox("Czy chcesz usunąć kartę z pamięci kontrolera?", MsgBoxStyle.OkCancel, "Zalvanix")
@@ -311,12 +311,12 @@ Partial Public Class Karty
             End With
             Tabelka_parametry.Close()
             Polaczenie.Close()
-            ' obliczenie adresown - 7
+            ' obliczenie adresów
             AdrLO = (Autonumer - 1) Mod 256
             AdrHI = (Autonumer - 1) \ 256
-            Wpisz_na_adresie_LAN_X()                                                ' 1 - po wybraniu zapisu do kontrolera
+            Wpisz_na_adresie_LAN_X()                                                ' po wybraniu zapisu do kontrolera
             Tasma.Value = 0
-            If Od2A = "E6" Then                                                                      ' 1 - (po wpisaniu) - przywrócenie karty z modułu "Wpisz_na_adresie" do analizy
+            If Od2A = "E6" Then                                                                      ' (po wpisaniu) - przywrócenie karty z modułu "Wpisz_na_adresie" do analizy
                 ' Success is judged only by the permission fields coming back as "00000000"; the
                 ' card fields are not compared.
                 If Od13A & Od14A & Od15A & Od16A = "00000000" Then

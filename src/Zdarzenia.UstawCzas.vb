@@ -136,7 +136,7 @@ Partial Public Class Zdarzenia
             ' Cleared before the receiver starts, so text from an earlier attempt is not read as
             ' this reply.
             Przyszlo_LAN = ""
-            '5)	Wysylanie komendy przez LAN 
+            ' Wysylanie komendy przez LAN 
 
             Strona_Serwer = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
             Dim A_Watek As Thread = New Thread(AddressOf Receivedata)
