@@ -36,10 +36,10 @@ Partial Public Class Karty
         On Error Resume Next
         Dim TsendBytes As [Byte]()
         Blad_Odczytu_Danych = "nie"
-        Dim a As Integer
+        Dim Liczba_Prob As Integer
         ' This is the retry budget. Each failed attempt takes one off, and a failure once it has
         ' reached 0 sets the error flag. That allows five sends in all, with 500 ms between them.
-        a = "4"
+        Liczba_Prob = "4"
         Tasma.Maximum = 4
         Tasma.Value = "0"
 ' Every retry jumps back here, so these fields are cleared each time and a reply from an earlier
@@ -114,10 +114,10 @@ nastepne:       '------------------------------Polecenia dla Ethenetu
         Me.Refresh()
         Tasma.Value = 2
         'Wysyłanie na adres LAN
-        Dim aaa As String
+        Dim Ramka As String
         ' Chr and Encoding.Default both go through the system ANSI code page, so on a single-byte
         ' code page each value becomes exactly one byte.
-        aaa = Chr(Hex_Dec(a1)) & Chr(Hex_Dec(a2)) & Chr(Hex_Dec(a3)) & Chr(Hex_Dec(a4)) & Chr(Hex_Dec(a5)) & Chr(Hex_Dec(a6)) & Chr(Hex_Dec(a7)) & Chr(Hex_Dec(a8)) & Chr(Hex_Dec(a9)) & Chr(Hex_Dec(a10)) & Chr(Hex_Dec(a11)) & Chr(Hex_Dec(a12)) & Chr(Hex_Dec(a13)) & Chr(Hex_Dec(a14)) & Chr(Hex_Dec(a15)) & Chr(Hex_Dec(a16)) & Chr(Hex_Dec(a17)) & Chr(Hex_Dec(a18)) & Chr(Hex_Dec(a19)) & Chr(Hex_Dec(a20)) & Chr(Hex_Dec(a21)) & Chr(Hex_Dec(a22)) & Chr(Hex_Dec(a23)) & Chr(Hex_Dec(a24)) & Chr(Hex_Dec(a25))
+        Ramka = Chr(Hex_Dec(a1)) & Chr(Hex_Dec(a2)) & Chr(Hex_Dec(a3)) & Chr(Hex_Dec(a4)) & Chr(Hex_Dec(a5)) & Chr(Hex_Dec(a6)) & Chr(Hex_Dec(a7)) & Chr(Hex_Dec(a8)) & Chr(Hex_Dec(a9)) & Chr(Hex_Dec(a10)) & Chr(Hex_Dec(a11)) & Chr(Hex_Dec(a12)) & Chr(Hex_Dec(a13)) & Chr(Hex_Dec(a14)) & Chr(Hex_Dec(a15)) & Chr(Hex_Dec(a16)) & Chr(Hex_Dec(a17)) & Chr(Hex_Dec(a18)) & Chr(Hex_Dec(a19)) & Chr(Hex_Dec(a20)) & Chr(Hex_Dec(a21)) & Chr(Hex_Dec(a22)) & Chr(Hex_Dec(a23)) & Chr(Hex_Dec(a24)) & Chr(Hex_Dec(a25))
         ' Cleared just before sending, so the wait loop only sees data that arrives after this
         ' send.
         Przyszlo_LAN = ""
@@ -126,7 +126,7 @@ nastepne:       '------------------------------Polecenia dla Ethenetu
         OdbierzDaneTHREAD = New Thread(AddressOf Receivedata)
         OdbierzDaneTHREAD.IsBackground = True
         OdbierzDaneTHREAD.Start()
-        TsendBytes = System.Text.Encoding.Default.GetBytes(aaa)
+        TsendBytes = System.Text.Encoding.Default.GetBytes(Ramka)
         Client.Send(TsendBytes, TsendBytes.Length, remoteep)
         ' Waits about two seconds. DoEvents keeps the form responsive while the reply is polled.
         CzasStart = DateAndTime.Timer
@@ -199,13 +199,13 @@ nastepne:       '------------------------------Polecenia dla Ethenetu
         Client = New UdpClient(1007)
         If (Od24A & Od25A) = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
         Else
-            If a = 0 Then
+            If Liczba_Prob = 0 Then
                 Blad_Odczytu_Danych = "tak"
                 GoTo Wyjdz
             End If
-            a = a - 1
+            Liczba_Prob = Liczba_Prob - 1
             ' The progress bar steps from 1 to 4 as retries are used up.
-            Tasma.Value = Tasma.Maximum - a
+            Tasma.Value = Tasma.Maximum - Liczba_Prob
             Sleep(500)
             GoTo nastepne
         End If

@@ -10,12 +10,12 @@ Partial Public Class Konfiguracja
         ' Any runtime error makes execution continue at the next statement, so a failed parse,
         ' send or socket call does not leave the retry loop.
         On Error Resume Next
-        Dim X As Integer
+        Dim Liczba_Prob As Integer
         ' Reset on every call; it becomes "tak" only when all five attempts fail.
         Blad_Odczytu_Danych = "nie"
         Dim WysyUDP() As Byte
         ' Five attempts in all: the X = 0 test runs before the decrement, so X goes 4, 3, 2, 1, 0.
-        X = "4"
+        Liczba_Prob = "4"
         ' The maximum is 4 because the bar advances once per failed attempt before the last.
         Tasma.Maximum = 4
         Tasma.Value = "0"
@@ -62,11 +62,11 @@ Partial Public Class Konfiguracja
             Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
-            Dim RClient As IPEndPoint
-            Dim Odbiermirs As Thread
+            Dim Odbiorca As IPEndPoint
+            Dim Watek As Thread
             Dim Zdarzenie1, Zdarzenie2, Zdarzenie3, Zdarzenie4, Zdarzenie5, Zdarzenie6, Zdarzenie7, Zdarzenie8, Zdarzenie9 As String
             Dim JakieZdarzenie1, JakieZdarzenie2, MIN1, MIN2, SEK1, SEK2, DZIEN1, DZIEN2, RODAJ1, ADDR1, RODAJ2, RODAJ3, ADDR2, ADDR3 As String
-            Dim RozkodowaneDane, CRC_HH, CRC_LL As String
+            Dim Ramka, CRC_HH, CRC_LL As String
 
             ' The request is 25 bytes: EB BB 54, the value of Ktora, 19 zero bytes, then two CRC
             ' bytes.
@@ -105,14 +105,14 @@ Partial Public Class Konfiguracja
             Me.Refresh()
             ' The 25 hex pairs become 25 characters, then bytes via Encoding.Default before
             ' sending.
-            RozkodowaneDane = (Chr(Hex_Dec(Zdarzenie1)) & Chr(Hex_Dec(Zdarzenie2)) & Chr(Hex_Dec(Zdarzenie3)) & Chr(Hex_Dec(Zdarzenie4)) & Chr(Hex_Dec(Zdarzenie5)) & Chr(Hex_Dec(Zdarzenie6)) & Chr(Hex_Dec(Zdarzenie7)) & Chr(Hex_Dec(Zdarzenie8)) & Chr(Hex_Dec(Zdarzenie9)) & Chr(Hex_Dec(JakieZdarzenie1)) & Chr(Hex_Dec(JakieZdarzenie2)) & Chr(Hex_Dec(MIN1)) & Chr(Hex_Dec(MIN2)) & Chr(Hex_Dec(SEK1)) & Chr(Hex_Dec(SEK2)) & Chr(Hex_Dec(DZIEN1)) & Chr(Hex_Dec(DZIEN2)) & Chr(Hex_Dec(RODAJ1)) & Chr(Hex_Dec(ADDR1)) & Chr(Hex_Dec(RODAJ2)) & Chr(Hex_Dec(ADDR2)) & Chr(Hex_Dec(RODAJ3)) & Chr(Hex_Dec(ADDR3)) & Chr(Hex_Dec(CRC_HH)) & Chr(Hex_Dec(CRC_LL)))
-            RClient = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
+            Ramka = (Chr(Hex_Dec(Zdarzenie1)) & Chr(Hex_Dec(Zdarzenie2)) & Chr(Hex_Dec(Zdarzenie3)) & Chr(Hex_Dec(Zdarzenie4)) & Chr(Hex_Dec(Zdarzenie5)) & Chr(Hex_Dec(Zdarzenie6)) & Chr(Hex_Dec(Zdarzenie7)) & Chr(Hex_Dec(Zdarzenie8)) & Chr(Hex_Dec(Zdarzenie9)) & Chr(Hex_Dec(JakieZdarzenie1)) & Chr(Hex_Dec(JakieZdarzenie2)) & Chr(Hex_Dec(MIN1)) & Chr(Hex_Dec(MIN2)) & Chr(Hex_Dec(SEK1)) & Chr(Hex_Dec(SEK2)) & Chr(Hex_Dec(DZIEN1)) & Chr(Hex_Dec(DZIEN2)) & Chr(Hex_Dec(RODAJ1)) & Chr(Hex_Dec(ADDR1)) & Chr(Hex_Dec(RODAJ2)) & Chr(Hex_Dec(ADDR2)) & Chr(Hex_Dec(RODAJ3)) & Chr(Hex_Dec(ADDR3)) & Chr(Hex_Dec(CRC_HH)) & Chr(Hex_Dec(CRC_LL)))
+            Odbiorca = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
             ' The receiver starts before the send so an early reply is not missed.
-            Odbiermirs = New Thread(AddressOf Receivedata)
-            Odbiermirs.IsBackground = True
-            Odbiermirs.Start()
-            WysyUDP = System.Text.Encoding.Default.GetBytes(RozkodowaneDane)
-            Client.Send(WysyUDP, WysyUDP.Length, RClient)
+            Watek = New Thread(AddressOf Receivedata)
+            Watek.IsBackground = True
+            Watek.Start()
+            WysyUDP = System.Text.Encoding.Default.GetBytes(Ramka)
+            Client.Send(WysyUDP, WysyUDP.Length, Odbiorca)
             ' Timer is in seconds, and storing it in an Integer rounds it, so the wait lasts
             ' roughly 1.5 to 2.5 seconds.
             CzasStart = DateAndTime.Timer
@@ -192,10 +192,10 @@ Partial Public Class Konfiguracja
             Client = New UdpClient(1007)
             ' Both sides come from Dec_Hex, so the text comparison matches byte for byte.
             If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then Exit Do
-            If X = 0 Then Blad_Odczytu_Danych = "tak" : Exit Do
-            X = X - 1
+            If Liczba_Prob = 0 Then Blad_Odczytu_Danych = "tak" : Exit Do
+            Liczba_Prob = Liczba_Prob - 1
             ' Example: after the second failure X is 2, so the bar shows 4 - 2 = 2.
-            Tasma.Value = Tasma.Maximum - X
+            Tasma.Value = Tasma.Maximum - Liczba_Prob
             Sleep(500)
 
         Loop

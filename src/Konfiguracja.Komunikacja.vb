@@ -9,14 +9,14 @@ Partial Class Konfiguracja
 
 
     ''' <summary>
-    ''' Polls the device up to five times: one first try plus four retries counted down in File.
+    ''' Polls the device up to five times: one first try plus four retries counted down in Liczba_Prob.
     ''' Each retry moves the progress bar one step.
     ''' </summary>
     Private Sub Test_linii_LAN_X()
         On Error Resume Next
         ' Stays "nie" unless every attempt fails with a bad checksum, then becomes "tak".
         Blad_Odczytu_Danych = "nie"
-        Dim File As Integer = "4"
+        Dim Liczba_Prob As Integer = "4"
         Tasma.Maximum = 4
         Tasma.Value = "0"
         Do
@@ -56,14 +56,14 @@ Partial Class Konfiguracja
             bajtQ = Dec_Hex(CRC_H) : bajtR = Dec_Hex(CRC_L) : Me.Refresh()
             ' Chr and Encoding.Default both use the system ANSI code page, so on a single-byte
             ' code page each character becomes exactly one byte 0–255.
-            Dim Byte2send As String = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajtA)) & Chr(Hex_Dec(bajtB)) & Chr(Hex_Dec(bajtC)) & Chr(Hex_Dec(bajtD)) & Chr(Hex_Dec(bajtE)) & Chr(Hex_Dec(bajtF)) & Chr(Hex_Dec(bajtG)) & Chr(Hex_Dec(bajtH)) & Chr(Hex_Dec(bajtI)) & Chr(Hex_Dec(bajtJ)) & Chr(Hex_Dec(bajtK)) & Chr(Hex_Dec(bajtL)) & Chr(Hex_Dec(bajtM)) & Chr(Hex_Dec(bajtN)) & Chr(Hex_Dec(bajtO)) & Chr(Hex_Dec(bajtP)) & Chr(Hex_Dec(bajtQ)) & Chr(Hex_Dec(bajtR))
+            Dim Ramka As String = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajtA)) & Chr(Hex_Dec(bajtB)) & Chr(Hex_Dec(bajtC)) & Chr(Hex_Dec(bajtD)) & Chr(Hex_Dec(bajtE)) & Chr(Hex_Dec(bajtF)) & Chr(Hex_Dec(bajtG)) & Chr(Hex_Dec(bajtH)) & Chr(Hex_Dec(bajtI)) & Chr(Hex_Dec(bajtJ)) & Chr(Hex_Dec(bajtK)) & Chr(Hex_Dec(bajtL)) & Chr(Hex_Dec(bajtM)) & Chr(Hex_Dec(bajtN)) & Chr(Hex_Dec(bajtO)) & Chr(Hex_Dec(bajtP)) & Chr(Hex_Dec(bajtQ)) & Chr(Hex_Dec(bajtR))
             ip = New IPEndPoint(IPAddress.Parse(AdresBR), 1007) 'wysyłamy przez wybrany interfejs sieciowy (w konfiguracji)
             ' The receiver starts before the send so a fast reply is not lost. It takes one
             ' datagram into Przyszlo_LAN.
             thread1 = New Thread(AddressOf Receivedata)
             thread1.IsBackground = True
             thread1.Start()
-            Dim sendbuf As Byte() = Encoding.Default.GetBytes(Byte2send)
+            Dim sendbuf As Byte() = Encoding.Default.GetBytes(Ramka)
             Client.Send(sendbuf, sendbuf.Length, ip)
             ' Timer counts seconds since midnight, so this waits about two seconds for a reply.
             CzasStart = DateAndTime.Timer
@@ -115,15 +115,15 @@ Partial Class Konfiguracja
             If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
                 Exit Do
             Else
-                ' File reaches 0 only after four failed retries, so this is the fifth failure.
-                If File = 0 Then
+                ' Liczba_Prob reaches 0 only after four failed retries, so this is the fifth failure.
+                If Liczba_Prob = 0 Then
                     Blad_Odczytu_Danych = "tak"
                     Exit Do
                 End If
             End If
-            File = File - 1
-            ' Example: after the second failure File is 2, so the bar shows 4 - 2 = 2.
-            Tasma.Value = Tasma.Maximum - File
+            Liczba_Prob = Liczba_Prob - 1
+            ' Example: after the second failure Liczba_Prob is 2, so the bar shows 4 - 2 = 2.
+            Tasma.Value = Tasma.Maximum - Liczba_Prob
             ' Blocks the UI thread for half a second between attempts.
             Sleep(500)
         Loop

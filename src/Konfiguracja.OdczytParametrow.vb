@@ -15,7 +15,7 @@ Partial Class Konfiguracja
         Tasma.Maximum = 4
         Tasma.Value = 0
 ' Each retry restarts here, so the request and its checksum are rebuilt every time.
-moz:
+Nastepna_proba:
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0 : Od19 = 0 : Od20 = 0 : Od21 = 0 : Od22 = 0 : Od23 = 0 : Od24 = 0 : Od25 = 0
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = "" : Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
@@ -55,18 +55,18 @@ moz:
         S24 = Dec_Hex(CRC_H)
         S25 = Dec_Hex(CRC_L)
         Refresh()
-        Dim BK As String = Chr(Hex_Dec(S1)) & Chr(Hex_Dec(S2)) & Chr(Hex_Dec(S3)) & Chr(Hex_Dec(S4)) & Chr(Hex_Dec(S5)) & Chr(Hex_Dec(S6)) & Chr(Hex_Dec(S7)) & Chr(Hex_Dec(S8)) & Chr(Hex_Dec(S9)) & Chr(Hex_Dec(S10)) & Chr(Hex_Dec(S11)) & Chr(Hex_Dec(S12)) & Chr(Hex_Dec(S13)) & Chr(Hex_Dec(S14)) & Chr(Hex_Dec(S15)) & Chr(Hex_Dec(S16)) & Chr(Hex_Dec(S17)) & Chr(Hex_Dec(S18)) & Chr(Hex_Dec(S19)) & Chr(Hex_Dec(S20)) & Chr(Hex_Dec(S21)) & Chr(Hex_Dec(S22)) & Chr(Hex_Dec(S23)) & Chr(Hex_Dec(S24)) & Chr(Hex_Dec(S25))
-        Dim EP As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
-        Dim tread As System.Threading.Thread
-        tread = New System.Threading.Thread(AddressOf Receivedata)
+        Dim Ramka As String = Chr(Hex_Dec(S1)) & Chr(Hex_Dec(S2)) & Chr(Hex_Dec(S3)) & Chr(Hex_Dec(S4)) & Chr(Hex_Dec(S5)) & Chr(Hex_Dec(S6)) & Chr(Hex_Dec(S7)) & Chr(Hex_Dec(S8)) & Chr(Hex_Dec(S9)) & Chr(Hex_Dec(S10)) & Chr(Hex_Dec(S11)) & Chr(Hex_Dec(S12)) & Chr(Hex_Dec(S13)) & Chr(Hex_Dec(S14)) & Chr(Hex_Dec(S15)) & Chr(Hex_Dec(S16)) & Chr(Hex_Dec(S17)) & Chr(Hex_Dec(S18)) & Chr(Hex_Dec(S19)) & Chr(Hex_Dec(S20)) & Chr(Hex_Dec(S21)) & Chr(Hex_Dec(S22)) & Chr(Hex_Dec(S23)) & Chr(Hex_Dec(S24)) & Chr(Hex_Dec(S25))
+        Dim Odbiorca As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
+        Dim Watek As System.Threading.Thread
+        Watek = New System.Threading.Thread(AddressOf Receivedata)
         ' Starting the receiver before sending leaves no window in which a quick reply could go
         ' unheard.
-        tread.IsBackground = True
-        tread.Start()
+        Watek.IsBackground = True
+        Watek.Start()
         ' Bytes 80 to FF round-trip only because Chr and Encoding.Default both use the current
         ' ANSI code page.
-        dane = System.Text.Encoding.Default.GetBytes(BK)
-        Client.Send(dane, dane.Length, EP)
+        dane = System.Text.Encoding.Default.GetBytes(Ramka)
+        Client.Send(dane, dane.Length, Odbiorca)
         ' Timer is a Double but CzasStart is an Integer, so the start time is rounded. For
         ' example, 100.3 gives 100 and a wait of about 1.7 s, while 100.7 gives 101 and a wait of
         ' about 2.3 s.
@@ -170,7 +170,7 @@ moz:
                 ' Each failed attempt moves the bar one step, from 1 up to 4 on the last retry.
                 Tasma.Value = Tasma.Maximum - Ile_Razy_Powtorzyc_Odczyt
                 Sleep(500)
-                GoTo moz
+                GoTo Nastepna_proba
             End If
         End If
         Tasma.Value = 0

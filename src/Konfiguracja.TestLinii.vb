@@ -81,8 +81,8 @@ Partial Public Class Konfiguracja
         Dim e As String
         Dim b As String
         Dim c As String
-        Dim byteToSend As String
-        Dim C0 As System.Threading.Thread
+        Dim Ramka As String
+        Dim Watek As System.Threading.Thread
         e = "EB"
         b = "BB"
         c = "AF"
@@ -148,21 +148,21 @@ Partial Public Class Konfiguracja
         T = Dec_Hex(CRC_H)
         U = Dec_Hex(CRC_L)
         Me.Refresh()
-        byteToSend = Chr(Hex_Dec(e)) & Chr(Hex_Dec(b)) & Chr(Hex_Dec(c)) & Chr(Hex_Dec(a)) & Chr(Hex_Dec(d)) & Chr(Hex_Dec(f)) & Chr(Hex_Dec(g)) & Chr(Hex_Dec(h)) & Chr(Hex_Dec(O)) & Chr(Hex_Dec(i)) & Chr(Hex_Dec(j)) & Chr(Hex_Dec(k)) & Chr(Hex_Dec(V)) & Chr(Hex_Dec(W)) & Chr(Hex_Dec(X)) & Chr(Hex_Dec(L)) & Chr(Hex_Dec(M)) & Chr(Hex_Dec(N)) & Chr(Hex_Dec(Y)) & Chr(Hex_Dec(PP)) & Chr(Hex_Dec(Q)) & Chr(Hex_Dec(R)) & Chr(Hex_Dec(S)) & Chr(Hex_Dec(T)) & Chr(Hex_Dec(U))
+        Ramka = Chr(Hex_Dec(e)) & Chr(Hex_Dec(b)) & Chr(Hex_Dec(c)) & Chr(Hex_Dec(a)) & Chr(Hex_Dec(d)) & Chr(Hex_Dec(f)) & Chr(Hex_Dec(g)) & Chr(Hex_Dec(h)) & Chr(Hex_Dec(O)) & Chr(Hex_Dec(i)) & Chr(Hex_Dec(j)) & Chr(Hex_Dec(k)) & Chr(Hex_Dec(V)) & Chr(Hex_Dec(W)) & Chr(Hex_Dec(X)) & Chr(Hex_Dec(L)) & Chr(Hex_Dec(M)) & Chr(Hex_Dec(N)) & Chr(Hex_Dec(Y)) & Chr(Hex_Dec(PP)) & Chr(Hex_Dec(Q)) & Chr(Hex_Dec(R)) & Chr(Hex_Dec(S)) & Chr(Hex_Dec(T)) & Chr(Hex_Dec(U))
 
 
-        Dim AnyIpEndPoint2 As System.Net.IPEndPoint
+        Dim Odbiorca As System.Net.IPEndPoint
 
-        AnyIpEndPoint2 = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
+        Odbiorca = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
         ' The receive thread starts before the send so that a fast reply is not missed.
-        C0 = New System.Threading.Thread(AddressOf Receivedata)
+        Watek = New System.Threading.Thread(AddressOf Receivedata)
         ' As a background thread it does not keep the process alive after the form closes.
-        C0.IsBackground = True
-        C0.Start()
+        Watek.IsBackground = True
+        Watek.Start()
         ' Chr and Encoding.Default must use the same code page, so that each value 0–255 becomes
         ' exactly one byte and the datagram stays 25 bytes long.
-        wysylka = System.Text.Encoding.Default.GetBytes(byteToSend)
-        Client.Send(wysylka, wysylka.Length, AnyIpEndPoint2)
+        wysylka = System.Text.Encoding.Default.GetBytes(Ramka)
+        Client.Send(wysylka, wysylka.Length, Odbiorca)
 
         CzasStart = DateAndTime.Timer
         ' Tasma runs 0 to 3; it is set to 1 once the frame is sent and back to 0 when the method

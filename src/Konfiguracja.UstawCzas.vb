@@ -25,13 +25,13 @@ Partial Public Class Konfiguracja
 	Private Sub Ustaw_Czas_LAN_X()
 		On Error Resume Next
 		
-		Dim i As Integer
+		Dim Liczba_Prob As Integer
 		
 		Blad_Odczytu_Danych = "nie"
 		Dim Sendbytes() As Byte
 		
 		'dozwolona liczba powtórzeń całkowita ile razy ma spróbować powtórzyć dane(zostanie poprzedzone wartością logiczną powodzenia)
-		i = 4
+		Liczba_Prob = 4
 		Tasma.Maximum = 4
 		Tasma.Value = "0"
 		
@@ -239,12 +239,12 @@ Partial Public Class Konfiguracja
 			If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
 				Exit Do
 			Else
-				If i = 0 Then
+				If Liczba_Prob = 0 Then
 					Blad_Odczytu_Danych = "tak"
 					Exit Do
 				Else
-					i = i - 1
-					Tasma.Value = Tasma.Maximum - i
+					Liczba_Prob = Liczba_Prob - 1
+					Tasma.Value = Tasma.Maximum - Liczba_Prob
 					' The pause gives the device time before the next attempt.
 					Sleep(500)
 				End If

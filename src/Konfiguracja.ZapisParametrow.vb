@@ -12,18 +12,18 @@ Partial Public Class Konfiguracja
     ''' </summary>
     Private Sub Wpisz_parametry_uzytkownika_X()
         Dim RozkazDoNadania_Tablica() As Byte
-        Dim SleepLicznik As Integer
+        Dim Liczba_Prob As Integer
         ' Any runtime error skips to the next line, so a bad AdresBR or a failed Send shows up
         ' only as a missing reply and a retry.
         On Error Resume Next
         Blad_Odczytu_Danych = "nie"
         ' Counts 4 down to 0, which gives one attempt plus four retries, each retry after a 500 ms
         ' pause.
-        SleepLicznik = "4"
-        Tasma.Maximum = SleepLicznik
+        Liczba_Prob = "4"
+        Tasma.Maximum = Liczba_Prob
         Tasma.Value = "0"
 ' Each retry jumps back here and rebuilds and resends the whole frame.
-Sleep_Ponownie:
+Nastepna_proba:
         Od1 = 0
         Od2 = 0
         Od3 = 0
@@ -65,7 +65,7 @@ Sleep_Ponownie:
         Przyszlo_LAN = ""
         Dim RozkazDoNadania As String
         Dim Odbior As Threading.Thread
-        Dim Komp As System.Net.IPEndPoint
+        Dim Odbiorca As System.Net.IPEndPoint
         Dim P_BB_Adres As String = "EB"
         Dim P_BB_P1 As String = "BB"
         Dim P_BB_P2 As String = "52"
@@ -126,14 +126,14 @@ Sleep_Ponownie:
         ' Encoding.Default. The byte sent equals the field value only if both steps use the same
         ' code page.
         RozkazDoNadania = Chr(Hex_Dec(P_BB_Adres)) & Chr(Hex_Dec(P_BB_P1)) & Chr(Hex_Dec(P_BB_P2)) & Chr(Hex_Dec(P_BB_P3A)) & Chr(Hex_Dec(P_BB_P4A)) & Chr(Hex_Dec(P_BB_P5A)) & Chr(Hex_Dec(P_BB_P6A)) & Chr(Hex_Dec(P_BB_P7)) & Chr(Hex_Dec(P_BB_P8)) & Chr(Hex_Dec(P_BB_P9)) & Chr(Hex_Dec(P_BB_P10A)) & Chr(Hex_Dec(P_BB_P11A)) & Chr(Hex_Dec(P_BB_P12A)) & Chr(Hex_Dec(P_BB_P13A)) & Chr(Hex_Dec(P_BB_P14A)) & Chr(Hex_Dec(P_BB_P15A)) & Chr(Hex_Dec(P_BB_P16A)) & Chr(Hex_Dec(P_BB_P17A)) & Chr(Hex_Dec(P_BB_P18A)) & Chr(Hex_Dec(P_BB_P19A)) & Chr(Hex_Dec(P_BB_P20)) & Chr(Hex_Dec(P_BB_P21)) & Chr(Hex_Dec(P_BB_P22)) & Chr(Hex_Dec(P_BB_P23)) & Chr(Hex_Dec(P_BB_P24))
-        Komp = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
+        Odbiorca = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
         ' The receiver thread starts before Send so that an early reply is not missed.
         ' IsBackground keeps it from holding the process open.
         Odbior = New Threading.Thread(AddressOf Receivedata)
         Odbior.IsBackground = True
         Odbior.Start()
         RozkazDoNadania_Tablica = System.Text.Encoding.Default.GetBytes(RozkazDoNadania)
-        Client.Send(RozkazDoNadania_Tablica, RozkazDoNadania_Tablica.Length, Komp)
+        Client.Send(RozkazDoNadania_Tablica, RozkazDoNadania_Tablica.Length, Odbiorca)
         ' Timer gives seconds since midnight as a Single. Storing it in an Integer rounds it, so
         ' the wait lasts between about 1.5 and 2.5 seconds.
         CzasStart = Microsoft.VisualBasic.DateAndTime.Timer()
@@ -211,14 +211,14 @@ Sleep_Ponownie:
         ' A match means success, so the empty branch falls through to the progress reset.
         If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
         Else
-            If SleepLicznik = "0" Then
+            If Liczba_Prob = "0" Then
                 Blad_Odczytu_Danych = "tak"
             Else
-                SleepLicznik = SleepLicznik - 1
-                ' Example: the first failure leaves SleepLicznik at 3, so the bar shows 1 of 4.
-                Tasma.Value = Tasma.Maximum - SleepLicznik
+                Liczba_Prob = Liczba_Prob - 1
+                ' Example: the first failure leaves Liczba_Prob at 3, so the bar shows 1 of 4.
+                Tasma.Value = Tasma.Maximum - Liczba_Prob
                 Call Sleep(500)
-                GoTo Sleep_Ponownie
+                GoTo Nastepna_proba
             End If
         End If
         ' The bar is reset after both success and final failure.

@@ -19,8 +19,8 @@ Partial Public Class Zdarzenia
         Tasma.Maximum = 11
         Tasma.Value = 0
 
-        Dim Linia As String
-        Dim A As Byte()
+        Dim Ramka As String
+        Dim Dane As Byte()
 
         Dim ReceiveThread As Threading.Thread
         Dim Iteracja As Short
@@ -29,10 +29,10 @@ Partial Public Class Zdarzenia
 
         Blad_Odczytu_Danych = "nie"
 
-        Dim Testowa As Integer
+        Dim Liczba_Prob As Integer
         ' Retry budget for the whole read, not per record: it is never restored after a good
         ' frame. The 11th checksum failure overall sets the error flag and stops.
-        Testowa = 10
+        Liczba_Prob = 10
 
         Tasma.Maximum = 10
         Tasma.Value = "0"
@@ -92,7 +92,7 @@ next_rekord:
 
             ' Each hex pair becomes one character, so the frame is 25 bytes: EB BB 58, Ktora,
             ' three address bytes, hour, minute and sixteen filler or checksum bytes.
-            Linia = Chr(Hex_Dec(EBch)) & Chr(Hex_Dec(BBch)) & Chr(Hex_Dec(Komendach)) & Chr(Hex_Dec(Ktorach)) & Chr(Hex_Dec(Adres_HHIch)) & Chr(Hex_Dec(Adres_HIch)) & Chr(Hex_Dec(Adres_LOch)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Hz)) & Chr(Hex_Dec(Hz1)) & Chr(Hex_Dec(Hz2)) & Chr(Hex_Dec(Hz3)) & Chr(Hex_Dec(Hz4)) & Chr(Hex_Dec(Hz5)) & Chr(Hex_Dec(Hz6)) & Chr(Hex_Dec(Hz7)) & Chr(Hex_Dec(Hz8)) & Chr(Hex_Dec(Hz9)) & Chr(Hex_Dec(Hz10)) & Chr(Hex_Dec(Hz11)) & Chr(Hex_Dec(Hz12)) & Chr(Hex_Dec(Hz13)) & Chr(Hex_Dec(Hz14)) & Chr(Hex_Dec(Hz15))
+            Ramka = Chr(Hex_Dec(EBch)) & Chr(Hex_Dec(BBch)) & Chr(Hex_Dec(Komendach)) & Chr(Hex_Dec(Ktorach)) & Chr(Hex_Dec(Adres_HHIch)) & Chr(Hex_Dec(Adres_HIch)) & Chr(Hex_Dec(Adres_LOch)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Hz)) & Chr(Hex_Dec(Hz1)) & Chr(Hex_Dec(Hz2)) & Chr(Hex_Dec(Hz3)) & Chr(Hex_Dec(Hz4)) & Chr(Hex_Dec(Hz5)) & Chr(Hex_Dec(Hz6)) & Chr(Hex_Dec(Hz7)) & Chr(Hex_Dec(Hz8)) & Chr(Hex_Dec(Hz9)) & Chr(Hex_Dec(Hz10)) & Chr(Hex_Dec(Hz11)) & Chr(Hex_Dec(Hz12)) & Chr(Hex_Dec(Hz13)) & Chr(Hex_Dec(Hz14)) & Chr(Hex_Dec(Hz15))
 
 
             Dim addr As System.Net.IPEndPoint
@@ -105,9 +105,9 @@ next_rekord:
 
             'Start the thread and keep listening
             ReceiveThread.Start()
-            A = System.Text.Encoding.Default.GetBytes(Linia)
+            Dane = System.Text.Encoding.Default.GetBytes(Ramka)
 
-            Client.Send(A, A.Length, addr)
+            Client.Send(Dane, Dane.Length, addr)
 
 
             CzasStart = DateAndTime.Timer
@@ -201,12 +201,12 @@ next_rekord:
                 'Jezeli sumakontrolna (Od24+Od25) zgadza sie w ramce odbiorczej ze suma obliczona to normalka
             Else
 
-                If Testowa = 0 Then
+                If Liczba_Prob = 0 Then
                     Blad_Odczytu_Danych = "tak"
                     Exit Do
                 Else
-                    Testowa = Testowa - 1
-                    Tasma.Value = Tasma.Maximum - Testowa
+                    Liczba_Prob = Liczba_Prob - 1
+                    Tasma.Value = Tasma.Maximum - Liczba_Prob
                     Sleep(1000)
                 End If
                 ' Re-sends the same address, since the address only moves after a good frame.

@@ -18,7 +18,7 @@ Partial Public Class Zdarzenia
     Private Sub Kasowanie_Zdarzen_LAN_X()
         ' Any failing statement is skipped and the loop goes on.
         On Error Resume Next
-        Dim returnData As Byte()
+        Dim Dane As Byte()
         Dim Licz_Proby_Odczytu As Integer
         Blad_Odczytu_Danych = "nie"
         Licz_Proby_Odczytu = "4"
@@ -100,7 +100,7 @@ Partial Public Class Zdarzenia
             Licz_CRC_L = Dec_Hex(CRC_L)
             Refresh()
             ' Frame layout: 9 header bytes, 14 data bytes, 2 CRC bytes, 25 in all.
-            Dim sendBytes As String = Chr(Hex_Dec(N1_0)) & Chr(Hex_Dec(N1_1)) & Chr(Hex_Dec(N1_2)) & Chr(Hex_Dec(N1_3)) & Chr(Hex_Dec(N1_4)) & Chr(Hex_Dec(N1_5)) & Chr(Hex_Dec(N1_6)) & Chr(Hex_Dec(N1_7)) & Chr(Hex_Dec(N1_8)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Dane13)) & Chr(Hex_Dec(Dane14)) & Chr(Hex_Dec(Licz_CRC_H)) & Chr(Hex_Dec(Licz_CRC_L))
+            Dim Ramka As String = Chr(Hex_Dec(N1_0)) & Chr(Hex_Dec(N1_1)) & Chr(Hex_Dec(N1_2)) & Chr(Hex_Dec(N1_3)) & Chr(Hex_Dec(N1_4)) & Chr(Hex_Dec(N1_5)) & Chr(Hex_Dec(N1_6)) & Chr(Hex_Dec(N1_7)) & Chr(Hex_Dec(N1_8)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Dane13)) & Chr(Hex_Dec(Dane14)) & Chr(Hex_Dec(Licz_CRC_H)) & Chr(Hex_Dec(Licz_CRC_L))
             ipep = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
             ' The receiver is started before Send so a fast reply is not missed; as a background
             ' thread it cannot keep the program running.
@@ -109,8 +109,8 @@ Partial Public Class Zdarzenia
             newThread.Start()
             ' Every character must map to exactly one byte in Encoding.Default, or the frame would
             ' no longer be 25 bytes.
-            returnData = System.Text.Encoding.Default.GetBytes(sendBytes)
-            Client.Send(returnData, returnData.Length, ipep)
+            Dane = System.Text.Encoding.Default.GetBytes(Ramka)
+            Client.Send(Dane, Dane.Length, ipep)
             CzasStart = DateAndTime.Timer
             ' CzasStart holds whole seconds, so the wait is about two seconds, not exact; DoEvents
             ' keeps the window responsive while the receive thread fills Przyszlo_LAN.

@@ -15,10 +15,10 @@ Partial Public Class Zdarzenia
         Blad_Odczytu_Danych = "nie"
         ' Counts down from 4 to 0. The zero check comes after the following wait, so with 4 the
         ' query is sent five times.
-        Dim licznik_pozycji_powtorzen_odczytu_danych_do_Strukty As Integer = 4
+        Dim Liczba_Prob As Integer = 4
 
-        Dim Dana As Byte()
-        Tasma.Maximum = licznik_pozycji_powtorzen_odczytu_danych_do_Strukty
+        Dim Dane As Byte()
+        Tasma.Maximum = Liczba_Prob
         Tasma.Value = 0
 
         Do
@@ -62,10 +62,10 @@ Partial Public Class Zdarzenia
             Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
-            Dim dd As String ' - dane do wysłania
+            Dim Ramka As String ' - dane do wysłania
 
-            Dim RheObsServer As Threading.Thread
-            Dim EPNadajeNaLANX As System.Net.IPEndPoint
+            Dim Watek As Threading.Thread
+            Dim Odbiorca As System.Net.IPEndPoint
 
             Dim EB, BB, D2, D3, D4, D5, D6, D7, D8, CRC_H_txt, CRC_L_txt, D9, D10, D11, D12, D13, D14, D15, D16, D17, D18, D19, D20, D21, D22 As String
 
@@ -111,18 +111,18 @@ Partial Public Class Zdarzenia
 
             Me.Refresh()
 
-            dd = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(D2)) & Chr(Hex_Dec(D3)) & Chr(Hex_Dec(D4)) & Chr(Hex_Dec(D5)) & Chr(Hex_Dec(D6)) & Chr(Hex_Dec(D7)) & Chr(Hex_Dec(D8)) & Chr(Hex_Dec(D9)) & Chr(Hex_Dec(D10)) & Chr(Hex_Dec(D11)) & Chr(Hex_Dec(D12)) & Chr(Hex_Dec(D13)) & Chr(Hex_Dec(D14)) & Chr(Hex_Dec(D15)) & Chr(Hex_Dec(D16)) & Chr(Hex_Dec(D17)) & Chr(Hex_Dec(D18)) & Chr(Hex_Dec(D19)) & Chr(Hex_Dec(D20)) & Chr(Hex_Dec(D21)) & Chr(Hex_Dec(D22)) & Chr(Hex_Dec(CRC_H_txt)) & Chr(Hex_Dec(CRC_L_txt))
+            Ramka = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(D2)) & Chr(Hex_Dec(D3)) & Chr(Hex_Dec(D4)) & Chr(Hex_Dec(D5)) & Chr(Hex_Dec(D6)) & Chr(Hex_Dec(D7)) & Chr(Hex_Dec(D8)) & Chr(Hex_Dec(D9)) & Chr(Hex_Dec(D10)) & Chr(Hex_Dec(D11)) & Chr(Hex_Dec(D12)) & Chr(Hex_Dec(D13)) & Chr(Hex_Dec(D14)) & Chr(Hex_Dec(D15)) & Chr(Hex_Dec(D16)) & Chr(Hex_Dec(D17)) & Chr(Hex_Dec(D18)) & Chr(Hex_Dec(D19)) & Chr(Hex_Dec(D20)) & Chr(Hex_Dec(D21)) & Chr(Hex_Dec(D22)) & Chr(Hex_Dec(CRC_H_txt)) & Chr(Hex_Dec(CRC_L_txt))
 
-            EPNadajeNaLANX = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
+            Odbiorca = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
 
-            RheObsServer = New System.Threading.Thread(AddressOf Receivedata)
-            RheObsServer.IsBackground = True
-            RheObsServer.Start()
+            Watek = New System.Threading.Thread(AddressOf Receivedata)
+            Watek.IsBackground = True
+            Watek.Start()
 
             ' Chr and Encoding.Default both go through the ANSI code page, so bytes above 7F
             ' depend on the two agreeing.
-            Dana = System.Text.Encoding.Default.GetBytes(dd)
-            Client.Send(Dana, Dana.Length, EPNadajeNaLANX)
+            Dane = System.Text.Encoding.Default.GetBytes(Ramka)
+            Client.Send(Dane, Dane.Length, Odbiorca)
 
 
             ' CzasStart is an Integer, so the start time is rounded to a whole second and the wait
@@ -208,15 +208,15 @@ Partial Public Class Zdarzenia
             ' On a match the loop ends with Blad_Odczytu_Danych still "nie".
             If (Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L)) Then Exit Do
 
-            If licznik_pozycji_powtorzen_odczytu_danych_do_Strukty = 0 Then
+            If Liczba_Prob = 0 Then
                 Blad_Odczytu_Danych = "tak"
                 ' ------------------------------------------------------------------------------------ Koniec -- - -
                 Exit Do
             End If
 
-            licznik_pozycji_powtorzen_odczytu_danych_do_Strukty -= 1
+            Liczba_Prob -= 1
             ' Counter 3 gives Value 1, and counter 0 fills the bar at 4 before the last try.
-            Tasma.Value = Tasma.Maximum - licznik_pozycji_powtorzen_odczytu_danych_do_Strukty
+            Tasma.Value = Tasma.Maximum - Liczba_Prob
             Sleep(500)
         Loop
 

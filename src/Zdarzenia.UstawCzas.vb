@@ -17,7 +17,7 @@ Partial Public Class Zdarzenia
         Dim Komenda, Adres, Sekundy, Minuty, Godziny, Dzien_ty_Tygodnia, Dzien, Miesiac, Rok As String
         Dim scc, scce, sccee, scceee, scceeee, scceeeee, scceeeeee, scceeeeeee As String
         Dim uC, uCe, uCee, uCeee, uCeeee, uCeeeee As String
-        Dim licba As Integer = 4
+        Dim Liczba_Prob As Integer = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
 
@@ -253,13 +253,13 @@ Partial Public Class Zdarzenia
             Else
                 ' Starting from 4, this gives five attempts in all. The error flag is set only
                 ' after the fifth attempt fails.
-                If licba = 0 Then
+                If Liczba_Prob = 0 Then
                     Blad_Odczytu_Danych = "tak"
                     Exit Do
                 End If
-                licba -= 1
+                Liczba_Prob -= 1
                 ' Failures 1 to 4 move the bar to 1, 2, 3 and 4, which matches Maximum = 4.
-                Tasma.Value = Tasma.Maximum - licba
+                Tasma.Value = Tasma.Maximum - Liczba_Prob
                 ' Sleep runs on the form thread, so the window does not respond during this pause.
                 Sleep(500)
             End If
