@@ -30,20 +30,18 @@ Partial Public Class Karty
 
             Dim Odbierz_Dane As Thread
             Dim Wysylanie As System.Net.IPEndPoint
-            Dim STX, DST, SDLE, AdrH, AdrL, BCC1, BCC2, BCC3, CRCH, CRCL As String '--CRC DLA WYMAGAJĄCYCH POLECEŃ Z ZALVANIX'U
-            Dim d0, d1, d2, d3, d4, d5, d6, d7, d8, d9, d10, d11, d12, d13, d14 As String
+            Dim STX, DST, SDLE, NrCzytnika, AdrH, AdrL, d1, d2, CRCL, CRCH As String '--CRC DLA WYMAGAJĄCYCH POLECEŃ Z ZALVANIX'U
+            Dim d0, d3, d4, d5, d6, d7, d8, d9, d10, d11, d12, d13, d14, d15, d16 As String
 
             STX = "EB"
             DST = "BB"
             SDLE = "57"
-            AdrH = Dec_Hex(Ktora)
-            AdrL = Dec_Hex(AdrHI)
-            BCC1 = Dec_Hex(AdrLO)
+            NrCzytnika = Dec_Hex(Ktora)
+            AdrH = Dec_Hex(AdrHI)
+            AdrL = Dec_Hex(AdrLO)
             d0 = "00"
-            BCC2 = "00"
-            BCC3 = "00" 'MOZE BYC I3 ALE NIE WAŻNA
             d1 = "00"
-            d2 = "00"
+            d2 = "00" 'MOZE BYC I3 ALE NIE WAŻNA
             d3 = "00"
             d4 = "00"
             d5 = "00"
@@ -56,20 +54,21 @@ Partial Public Class Karty
             d12 = "00"
             d13 = "00"
             d14 = "00"
+            d15 = "00"
+            d16 = "00"
             ' These placeholders must still be "00" when the CRC string is built. The reply check
             ' also appends "0000" after 23 bytes, so both sides use 23 bytes plus two zero bytes.
-            CRCL = "00"
             CRCH = "00"
-            LiczbaCCITTdoPoliczenia = STX + DST + SDLE + AdrH + AdrL + BCC1 + d0 + BCC2 + BCC3 + d1 + d2 + d3 + d4 + d5 + d6 + d7 + d8 + d9 + d10 + d11 + d12 + d13 + d14 + CRCL + CRCH
+            CRCL = "00"
+            LiczbaCCITTdoPoliczenia = STX + DST + SDLE + NrCzytnika + AdrH + AdrL + d0 + d1 + d2 + d3 + d4 + d5 + d6 + d7 + d8 + d9 + d10 + d11 + d12 + d13 + d14 + d15 + d16 + CRCH + CRCL
             Call LICZENIE_CCITT_ZALVANIX()
-            ' The names cross: CRC_H goes into the CRCL slot, which is sent first, so the frame
-            ' carries the high byte before the low.
-            CRCL = Dec_Hex(CRC_H)
-            CRCH = Dec_Hex(CRC_L)
+            ' The frame carries the high byte of the CRC before the low.
+            CRCH = Dec_Hex(CRC_H)
+            CRCL = Dec_Hex(CRC_L)
 
             Me.Refresh()
             Tasma.Value = 2
-            Send_buffer_byte = System.Text.Encoding.Default.GetBytes(Chr(Hex_Dec(STX)) + Chr(Hex_Dec(DST)) + Chr(Hex_Dec(SDLE)) + Chr(Hex_Dec(AdrH)) + Chr(Hex_Dec(AdrL)) + Chr(Hex_Dec(BCC1)) + Chr(Hex_Dec(d0)) + Chr(Hex_Dec(BCC2)) + Chr(Hex_Dec(BCC3)) + Chr(Hex_Dec(d1)) + Chr(Hex_Dec(d2)) + Chr(Hex_Dec(d3)) + Chr(Hex_Dec(d4)) + Chr(Hex_Dec(d5)) + Chr(Hex_Dec(d6)) + Chr(Hex_Dec(d7)) + Chr(Hex_Dec(d8)) + Chr(Hex_Dec(d9)) + Chr(Hex_Dec(d10)) + Chr(Hex_Dec(d11)) + Chr(Hex_Dec(d12)) + Chr(Hex_Dec(d13)) + Chr(Hex_Dec(d14)) + Chr(Hex_Dec(CRCL)) + Chr(Hex_Dec(CRCH)))
+            Send_buffer_byte = System.Text.Encoding.Default.GetBytes(Chr(Hex_Dec(STX)) + Chr(Hex_Dec(DST)) + Chr(Hex_Dec(SDLE)) + Chr(Hex_Dec(NrCzytnika)) + Chr(Hex_Dec(AdrH)) + Chr(Hex_Dec(AdrL)) + Chr(Hex_Dec(d0)) + Chr(Hex_Dec(d1)) + Chr(Hex_Dec(d2)) + Chr(Hex_Dec(d3)) + Chr(Hex_Dec(d4)) + Chr(Hex_Dec(d5)) + Chr(Hex_Dec(d6)) + Chr(Hex_Dec(d7)) + Chr(Hex_Dec(d8)) + Chr(Hex_Dec(d9)) + Chr(Hex_Dec(d10)) + Chr(Hex_Dec(d11)) + Chr(Hex_Dec(d12)) + Chr(Hex_Dec(d13)) + Chr(Hex_Dec(d14)) + Chr(Hex_Dec(d15)) + Chr(Hex_Dec(d16)) + Chr(Hex_Dec(CRCH)) + Chr(Hex_Dec(CRCL)))
             ' Cleared before the receiver starts so an earlier reply is not parsed as this one.
             Przyszlo_LAN = ""
             Wysylanie = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)

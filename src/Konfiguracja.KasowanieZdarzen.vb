@@ -64,48 +64,48 @@ Partial Public Class Konfiguracja
 
             Dim Odbiorca As IPEndPoint
             Dim Watek As Thread
-            Dim Zdarzenie1, Zdarzenie2, Zdarzenie3, Zdarzenie4, Zdarzenie5, Zdarzenie6, Zdarzenie7, Zdarzenie8, Zdarzenie9 As String
-            Dim JakieZdarzenie1, JakieZdarzenie2, MIN1, MIN2, SEK1, SEK2, DZIEN1, DZIEN2, RODAJ1, ADDR1, RODAJ2, RODAJ3, ADDR2, ADDR3 As String
+            Dim bajt1, bajt2, bajt3, bajt4, bajt5, bajt6, bajt7, bajt8, bajt9 As String
+            Dim bajt10, bajt11, bajt12, bajt13, bajt14, bajt15, bajt16, bajt17, bajt18, bajt19, bajt20, bajt22, bajt21, bajt23 As String
             Dim Ramka, CRC_HH, CRC_LL As String
 
             ' The request is 25 bytes: EB BB 54, the value of Ktora, 19 zero bytes, then two CRC
             ' bytes.
-            Zdarzenie1 = "EB"
-            Zdarzenie2 = "BB"
-            Zdarzenie3 = "54"
-            Zdarzenie4 = Dec_Hex(Ktora)
-            Zdarzenie5 = "00"
-            Zdarzenie6 = "00"
-            Zdarzenie7 = "00"
-            Zdarzenie8 = "00"
-            Zdarzenie9 = "00"
-            JakieZdarzenie1 = "00"
-            JakieZdarzenie2 = "00"
-            MIN1 = "00"
-            MIN2 = "00"
-            SEK1 = "00"
-            SEK2 = "00"
-            DZIEN1 = "00"
-            DZIEN2 = "00"
-            RODAJ1 = "00"
-            ADDR1 = "00"
-            RODAJ2 = "00"
-            ADDR2 = "00"
-            RODAJ3 = "00"
-            ADDR3 = "00"
+            bajt1 = "EB"
+            bajt2 = "BB"
+            bajt3 = "54"
+            bajt4 = Dec_Hex(Ktora)
+            bajt5 = "00"
+            bajt6 = "00"
+            bajt7 = "00"
+            bajt8 = "00"
+            bajt9 = "00"
+            bajt10 = "00"
+            bajt11 = "00"
+            bajt12 = "00"
+            bajt13 = "00"
+            bajt14 = "00"
+            bajt15 = "00"
+            bajt16 = "00"
+            bajt17 = "00"
+            bajt18 = "00"
+            bajt19 = "00"
+            bajt20 = "00"
+            bajt21 = "00"
+            bajt22 = "00"
+            bajt23 = "00"
             CRC_HH = "00"
             CRC_LL = "00"
             ' The CRC bytes are "00" here, so the checksum covers the frame with a zeroed CRC
             ' field. The call below works on LiczbaCCITTdoPoliczenia, which must be set first, and
             ' CRC_H and CRC_L are read after it.
-            LiczbaCCITTdoPoliczenia = Zdarzenie1 & Zdarzenie2 & Zdarzenie3 & Zdarzenie4 & Zdarzenie5 & Zdarzenie6 & Zdarzenie7 & Zdarzenie8 & Zdarzenie9 & JakieZdarzenie1 & JakieZdarzenie2 & MIN1 & MIN2 & SEK1 & SEK2 & DZIEN1 & DZIEN2 & RODAJ1 & ADDR1 & RODAJ2 & ADDR2 & RODAJ3 & ADDR3 & CRC_HH & CRC_LL 'obliczamy CRC
+            LiczbaCCITTdoPoliczenia = bajt1 & bajt2 & bajt3 & bajt4 & bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajt10 & bajt11 & bajt12 & bajt13 & bajt14 & bajt15 & bajt16 & bajt17 & bajt18 & bajt19 & bajt20 & bajt21 & bajt22 & bajt23 & CRC_HH & CRC_LL 'obliczamy CRC
             Call LICZENIE_CCITT_ZALVANIX()
             CRC_HH = Dec_Hex(CRC_H)
             CRC_LL = Dec_Hex(CRC_L)
             Me.Refresh()
             ' The 25 hex pairs become 25 characters, then bytes via Encoding.Default before
             ' sending.
-            Ramka = (Chr(Hex_Dec(Zdarzenie1)) & Chr(Hex_Dec(Zdarzenie2)) & Chr(Hex_Dec(Zdarzenie3)) & Chr(Hex_Dec(Zdarzenie4)) & Chr(Hex_Dec(Zdarzenie5)) & Chr(Hex_Dec(Zdarzenie6)) & Chr(Hex_Dec(Zdarzenie7)) & Chr(Hex_Dec(Zdarzenie8)) & Chr(Hex_Dec(Zdarzenie9)) & Chr(Hex_Dec(JakieZdarzenie1)) & Chr(Hex_Dec(JakieZdarzenie2)) & Chr(Hex_Dec(MIN1)) & Chr(Hex_Dec(MIN2)) & Chr(Hex_Dec(SEK1)) & Chr(Hex_Dec(SEK2)) & Chr(Hex_Dec(DZIEN1)) & Chr(Hex_Dec(DZIEN2)) & Chr(Hex_Dec(RODAJ1)) & Chr(Hex_Dec(ADDR1)) & Chr(Hex_Dec(RODAJ2)) & Chr(Hex_Dec(ADDR2)) & Chr(Hex_Dec(RODAJ3)) & Chr(Hex_Dec(ADDR3)) & Chr(Hex_Dec(CRC_HH)) & Chr(Hex_Dec(CRC_LL)))
+            Ramka = (Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt2)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt4)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajt10)) & Chr(Hex_Dec(bajt11)) & Chr(Hex_Dec(bajt12)) & Chr(Hex_Dec(bajt13)) & Chr(Hex_Dec(bajt14)) & Chr(Hex_Dec(bajt15)) & Chr(Hex_Dec(bajt16)) & Chr(Hex_Dec(bajt17)) & Chr(Hex_Dec(bajt18)) & Chr(Hex_Dec(bajt19)) & Chr(Hex_Dec(bajt20)) & Chr(Hex_Dec(bajt21)) & Chr(Hex_Dec(bajt22)) & Chr(Hex_Dec(bajt23)) & Chr(Hex_Dec(CRC_HH)) & Chr(Hex_Dec(CRC_LL)))
             Odbiorca = New IPEndPoint(IPAddress.Parse(AdresBR), 1007)
             ' The receiver starts before the send so an early reply is not missed.
             Watek = New Thread(AddressOf Receivedata)

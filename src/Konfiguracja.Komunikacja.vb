@@ -25,38 +25,38 @@ Partial Class Konfiguracja
             Dim thread1 As Thread
             Dim ip As IPEndPoint
             Dim bajt1 As String = "EB"
-            Dim bajt3 As String = "BB"
-            Dim bajt5 As String = "50"
-            Dim bajt6 As String = Dec_Hex(Ktora)
+            Dim bajt2 As String = "BB"
+            Dim bajt3 As String = "50"
+            Dim bajt4 As String = Dec_Hex(Ktora)
+            Dim bajt5 As String = "00"
+            Dim bajt6 As String = "00"
             Dim bajt7 As String = "00"
             Dim bajt8 As String = "00"
             Dim bajt9 As String = "00"
-            Dim bajtA As String = "00"
-            Dim bajtB As String = "00"
-            Dim bajtC As String = "00"
-            Dim bajtD As String = "00"
-            Dim bajtE As String = "00"
-            Dim bajtF As String = "00"
-            Dim bajtG As String = "00"
-            Dim bajtH As String = "00"
-            Dim bajtI As String = "00"
-            Dim bajtJ As String = "00"
-            Dim bajtK As String = "00"
-            Dim bajtL As String = "00"
-            Dim bajtM As String = "00"
-            Dim bajtN As String = "00"
-            Dim bajtO As String = "00"
-            Dim bajtP As String = "00"
-            Dim bajtQ As String = "00"
-            Dim bajtR As String = "00"
+            Dim bajt10 As String = "00"
+            Dim bajt11 As String = "00"
+            Dim bajt12 As String = "00"
+            Dim bajt13 As String = "00"
+            Dim bajt14 As String = "00"
+            Dim bajt15 As String = "00"
+            Dim bajt16 As String = "00"
+            Dim bajt17 As String = "00"
+            Dim bajt18 As String = "00"
+            Dim bajt19 As String = "00"
+            Dim bajt20 As String = "00"
+            Dim bajt21 As String = "00"
+            Dim bajt22 As String = "00"
+            Dim bajt23 As String = "00"
+            Dim bajt24 As String = "00"
+            Dim bajt25 As String = "00"
             ' The 25-byte frame is checksummed with its last two bytes as zeros; those bytes are
             ' then replaced by CRC_H and CRC_L.
-            LiczbaCCITTdoPoliczenia = bajt1 & bajt3 & bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajtA & bajtB & bajtC & bajtD & bajtE & bajtF & bajtG & bajtH & bajtI & bajtJ & bajtK & bajtL & bajtM & bajtN & bajtO & bajtP & bajtQ & bajtR
+            LiczbaCCITTdoPoliczenia = bajt1 & bajt2 & bajt3 & bajt4 & bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajt10 & bajt11 & bajt12 & bajt13 & bajt14 & bajt15 & bajt16 & bajt17 & bajt18 & bajt19 & bajt20 & bajt21 & bajt22 & bajt23 & bajt24 & bajt25
             LICZENIE_CCITT_ZALVANIX()
-            bajtQ = Dec_Hex(CRC_H) : bajtR = Dec_Hex(CRC_L) : Me.Refresh()
+            bajt24 = Dec_Hex(CRC_H) : bajt25 = Dec_Hex(CRC_L) : Me.Refresh()
             ' Chr and Encoding.Default both use the system ANSI code page, so on a single-byte
             ' code page each character becomes exactly one byte 0–255.
-            Dim Ramka As String = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajtA)) & Chr(Hex_Dec(bajtB)) & Chr(Hex_Dec(bajtC)) & Chr(Hex_Dec(bajtD)) & Chr(Hex_Dec(bajtE)) & Chr(Hex_Dec(bajtF)) & Chr(Hex_Dec(bajtG)) & Chr(Hex_Dec(bajtH)) & Chr(Hex_Dec(bajtI)) & Chr(Hex_Dec(bajtJ)) & Chr(Hex_Dec(bajtK)) & Chr(Hex_Dec(bajtL)) & Chr(Hex_Dec(bajtM)) & Chr(Hex_Dec(bajtN)) & Chr(Hex_Dec(bajtO)) & Chr(Hex_Dec(bajtP)) & Chr(Hex_Dec(bajtQ)) & Chr(Hex_Dec(bajtR))
+            Dim Ramka As String = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt2)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt4)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajt10)) & Chr(Hex_Dec(bajt11)) & Chr(Hex_Dec(bajt12)) & Chr(Hex_Dec(bajt13)) & Chr(Hex_Dec(bajt14)) & Chr(Hex_Dec(bajt15)) & Chr(Hex_Dec(bajt16)) & Chr(Hex_Dec(bajt17)) & Chr(Hex_Dec(bajt18)) & Chr(Hex_Dec(bajt19)) & Chr(Hex_Dec(bajt20)) & Chr(Hex_Dec(bajt21)) & Chr(Hex_Dec(bajt22)) & Chr(Hex_Dec(bajt23)) & Chr(Hex_Dec(bajt24)) & Chr(Hex_Dec(bajt25))
             ip = New IPEndPoint(IPAddress.Parse(AdresBR), 1007) 'wysyłamy przez wybrany interfejs sieciowy (w konfiguracji)
             ' The receiver starts before the send so a fast reply is not lost. It takes one
             ' datagram into Przyszlo_LAN.

@@ -21,41 +21,41 @@ Nastepna_proba:
         Przyszlo_LAN = ""
         ' The request is 25 bytes. It starts with the EB BB 53 header, then the user index, then
         ' zero padding.
-        Dim S1 As String = "EB"
-        Dim S2 As String = "BB"
-        Dim S3 As String = "53"
-        Dim S4 As String = Dec_Hex(Ktora)
-        Dim S5 As String = "00"
-        Dim S6 As String = "00"
-        Dim S7 As String = "00"
-        Dim S8 As String = "00"
-        Dim S9 As String = "00"
-        Dim S10 As String = "00"
-        Dim S11 As String = "00"
-        Dim S12 As String = "00"
-        Dim S13 As String = "00"
-        Dim S14 As String = "00"
-        Dim S15 As String = "00"
-        Dim S16 As String = "00"
-        Dim S17 As String = "00"
-        Dim S18 As String = "00"
-        Dim S19 As String = "00"
-        Dim S20 As String = "00"
-        Dim S21 As String = "00"
-        Dim S22 As String = "00"
-        Dim S23 As String = "00"
-        Dim S24 As String = "00"
-        Dim S25 As String = "00"
+        Dim bajt1 As String = "EB"
+        Dim bajt2 As String = "BB"
+        Dim bajt3 As String = "53"
+        Dim bajt4 As String = Dec_Hex(Ktora)
+        Dim bajt5 As String = "00"
+        Dim bajt6 As String = "00"
+        Dim bajt7 As String = "00"
+        Dim bajt8 As String = "00"
+        Dim bajt9 As String = "00"
+        Dim bajt10 As String = "00"
+        Dim bajt11 As String = "00"
+        Dim bajt12 As String = "00"
+        Dim bajt13 As String = "00"
+        Dim bajt14 As String = "00"
+        Dim bajt15 As String = "00"
+        Dim bajt16 As String = "00"
+        Dim bajt17 As String = "00"
+        Dim bajt18 As String = "00"
+        Dim bajt19 As String = "00"
+        Dim bajt20 As String = "00"
+        Dim bajt21 As String = "00"
+        Dim bajt22 As String = "00"
+        Dim bajt23 As String = "00"
+        Dim bajt24 As String = "00"
+        Dim bajt25 As String = "00"
         ' The checksum routine reads this field and writes CRC_H and CRC_L, so this field must be
         ' set before every call.
-        LiczbaCCITTdoPoliczenia = S1 & S2 & S3 & S4 & S5 & S6 & S7 & S8 & S9 & S10 & S11 & S12 & S13 & S14 & S15 & S16 & S17 & S18 & S19 & S20 & S21 & S22 & S23 & S24 & S25
+        LiczbaCCITTdoPoliczenia = bajt1 & bajt2 & bajt3 & bajt4 & bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajt10 & bajt11 & bajt12 & bajt13 & bajt14 & bajt15 & bajt16 & bajt17 & bajt18 & bajt19 & bajt20 & bajt21 & bajt22 & bajt23 & bajt24 & bajt25
         LICZENIE_CCITT_ZALVANIX()
         ' The checksum is computed with its own two bytes as 00 and only then written into them.
         ' The reply is checked the same way.
-        S24 = Dec_Hex(CRC_H)
-        S25 = Dec_Hex(CRC_L)
+        bajt24 = Dec_Hex(CRC_H)
+        bajt25 = Dec_Hex(CRC_L)
         Refresh()
-        Dim Ramka As String = Chr(Hex_Dec(S1)) & Chr(Hex_Dec(S2)) & Chr(Hex_Dec(S3)) & Chr(Hex_Dec(S4)) & Chr(Hex_Dec(S5)) & Chr(Hex_Dec(S6)) & Chr(Hex_Dec(S7)) & Chr(Hex_Dec(S8)) & Chr(Hex_Dec(S9)) & Chr(Hex_Dec(S10)) & Chr(Hex_Dec(S11)) & Chr(Hex_Dec(S12)) & Chr(Hex_Dec(S13)) & Chr(Hex_Dec(S14)) & Chr(Hex_Dec(S15)) & Chr(Hex_Dec(S16)) & Chr(Hex_Dec(S17)) & Chr(Hex_Dec(S18)) & Chr(Hex_Dec(S19)) & Chr(Hex_Dec(S20)) & Chr(Hex_Dec(S21)) & Chr(Hex_Dec(S22)) & Chr(Hex_Dec(S23)) & Chr(Hex_Dec(S24)) & Chr(Hex_Dec(S25))
+        Dim Ramka As String = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt2)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt4)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajt10)) & Chr(Hex_Dec(bajt11)) & Chr(Hex_Dec(bajt12)) & Chr(Hex_Dec(bajt13)) & Chr(Hex_Dec(bajt14)) & Chr(Hex_Dec(bajt15)) & Chr(Hex_Dec(bajt16)) & Chr(Hex_Dec(bajt17)) & Chr(Hex_Dec(bajt18)) & Chr(Hex_Dec(bajt19)) & Chr(Hex_Dec(bajt20)) & Chr(Hex_Dec(bajt21)) & Chr(Hex_Dec(bajt22)) & Chr(Hex_Dec(bajt23)) & Chr(Hex_Dec(bajt24)) & Chr(Hex_Dec(bajt25))
         Dim Odbiorca As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
         Dim Watek As System.Threading.Thread
         Watek = New System.Threading.Thread(AddressOf Receivedata)

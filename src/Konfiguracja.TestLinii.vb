@@ -14,7 +14,7 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         Dim wysylka() As Byte
 
-        Dim a As String
+        Dim bajt4 As String
         Tasma.Maximum = 3
         Tasma.Value = "0"
         Od1 = 0
@@ -78,77 +78,77 @@ Partial Public Class Konfiguracja
 
         Przyszlo_LAN = ""
 
-        Dim e As String
-        Dim b As String
-        Dim c As String
+        Dim bajt1 As String
+        Dim bajt2 As String
+        Dim bajt3 As String
         Dim Ramka As String
         Dim Watek As System.Threading.Thread
-        e = "EB"
-        b = "BB"
-        c = "AF"
-        a = Dec_Hex(Ktora)
-        Dim d As String
-        Dim f As String
-        Dim g As String
-        Dim h As String
-        Dim O As String
+        bajt1 = "EB"
+        bajt2 = "BB"
+        bajt3 = "AF"
+        bajt4 = Dec_Hex(Ktora)
+        Dim bajt5 As String
+        Dim bajt6 As String
+        Dim bajt7 As String
+        Dim bajt8 As String
+        Dim bajt9 As String
 
-        d = "00"
-        f = "00"
-        g = "00"
-        h = "00"
-        O = "00"
+        bajt5 = "00"
+        bajt6 = "00"
+        bajt7 = "00"
+        bajt8 = "00"
+        bajt9 = "00"
 
-        Dim i As String
-        Dim j As String
-        Dim k As String
-        Dim V As String
-        Dim W As String
-        Dim X As String
-        Dim L As String
-        Dim M As String
-        Dim N As String
-        Dim Y As String
-        i = "00"
-        j = "00"
-        k = "00"
-        V = "00"
-        W = "00"
-        X = "00"
-        L = Dec_Hex(S16)
-        M = Dec_Hex(CRC_H)
-        N = Dec_Hex(CRC_L)
-        Y = "00"
+        Dim bajt10 As String
+        Dim bajt11 As String
+        Dim bajt12 As String
+        Dim bajt13 As String
+        Dim bajt14 As String
+        Dim bajt15 As String
+        Dim bajt16 As String
+        Dim bajt17 As String
+        Dim bajt18 As String
+        Dim bajt19 As String
+        bajt10 = "00"
+        bajt11 = "00"
+        bajt12 = "00"
+        bajt13 = "00"
+        bajt14 = "00"
+        bajt15 = "00"
+        bajt16 = Dec_Hex(S16)
+        bajt17 = Dec_Hex(CRC_H)
+        bajt18 = Dec_Hex(CRC_L)
+        bajt19 = "00"
 
-        Dim PP As String
-        Dim Q As String
-        Dim R As String
-        Dim S As String
-        Dim T As String
-        Dim U As String
+        Dim bajt20 As String
+        Dim bajt21 As String
+        Dim bajt22 As String
+        Dim bajt23 As String
+        Dim bajt24 As String
+        Dim bajt25 As String
 
         ' CRC  EB            BB            AF           Numer.Czuj      Zakres
 
-        PP = "00"
-        Q = "00"
-        R = "00"
-        S = "00"
-        T = "00"
-        U = "00"
-        ' 25 hex pairs in send order; T and U are still "00" here, so the CRC is computed over the
-        ' frame with its last two bytes zeroed.
-        LiczbaCCITTdoPoliczenia = e & b & c & a &
-        d & f & g & h & O & i & j & k & V & W & X & L & M & N & Y & PP & Q & R & S & T & U
+        bajt20 = "00"
+        bajt21 = "00"
+        bajt22 = "00"
+        bajt23 = "00"
+        bajt24 = "00"
+        bajt25 = "00"
+        ' 25 hex pairs in send order; bajt24 and bajt25 are still "00" here, so the CRC is computed
+        ' over the frame with its last two bytes zeroed.
+        LiczbaCCITTdoPoliczenia = bajt1 & bajt2 & bajt3 & bajt4 &
+        bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajt10 & bajt11 & bajt12 & bajt13 & bajt14 & bajt15 & bajt16 & bajt17 & bajt18 & bajt19 & bajt20 & bajt21 & bajt22 & bajt23 & bajt24 & bajt25
 
-        ' This call overwrites CRC_H and CRC_L, so M and N must already hold the first CRC from
-        ' LICZENIE_CCITT by this point.
+        ' This call overwrites CRC_H and CRC_L, so bajt17 and bajt18 must already hold the first CRC
+        ' from LICZENIE_CCITT by this point.
         LICZENIE_CCITT_ZALVANIX()
 
         ' The two zero bytes are now replaced by the CRC just computed, giving the 25-byte frame.
-        T = Dec_Hex(CRC_H)
-        U = Dec_Hex(CRC_L)
+        bajt24 = Dec_Hex(CRC_H)
+        bajt25 = Dec_Hex(CRC_L)
         Me.Refresh()
-        Ramka = Chr(Hex_Dec(e)) & Chr(Hex_Dec(b)) & Chr(Hex_Dec(c)) & Chr(Hex_Dec(a)) & Chr(Hex_Dec(d)) & Chr(Hex_Dec(f)) & Chr(Hex_Dec(g)) & Chr(Hex_Dec(h)) & Chr(Hex_Dec(O)) & Chr(Hex_Dec(i)) & Chr(Hex_Dec(j)) & Chr(Hex_Dec(k)) & Chr(Hex_Dec(V)) & Chr(Hex_Dec(W)) & Chr(Hex_Dec(X)) & Chr(Hex_Dec(L)) & Chr(Hex_Dec(M)) & Chr(Hex_Dec(N)) & Chr(Hex_Dec(Y)) & Chr(Hex_Dec(PP)) & Chr(Hex_Dec(Q)) & Chr(Hex_Dec(R)) & Chr(Hex_Dec(S)) & Chr(Hex_Dec(T)) & Chr(Hex_Dec(U))
+        Ramka = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt2)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt4)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajt10)) & Chr(Hex_Dec(bajt11)) & Chr(Hex_Dec(bajt12)) & Chr(Hex_Dec(bajt13)) & Chr(Hex_Dec(bajt14)) & Chr(Hex_Dec(bajt15)) & Chr(Hex_Dec(bajt16)) & Chr(Hex_Dec(bajt17)) & Chr(Hex_Dec(bajt18)) & Chr(Hex_Dec(bajt19)) & Chr(Hex_Dec(bajt20)) & Chr(Hex_Dec(bajt21)) & Chr(Hex_Dec(bajt22)) & Chr(Hex_Dec(bajt23)) & Chr(Hex_Dec(bajt24)) & Chr(Hex_Dec(bajt25))
 
 
         Dim Odbiorca As System.Net.IPEndPoint

@@ -66,66 +66,66 @@ Nastepna_proba:
         Dim RozkazDoNadania As String
         Dim Odbior As Threading.Thread
         Dim Odbiorca As System.Net.IPEndPoint
-        Dim P_BB_Adres As String = "EB"
-        Dim P_BB_P1 As String = "BB"
-        Dim P_BB_P2 As String = "52"
-        Dim P_BB_P3A As String
-        Dim P_BB_P4A As String
-        Dim P_BB_P5A As String
-        Dim P_BB_P6A As String
-        Dim P_BB_P7 As String
-        Dim P_BB_P8 As String
-        Dim P_BB_P9 As String
-        Dim P_BB_P10A As String
-        Dim P_BB_P11A As String
-        Dim P_BB_P12A As String
-        Dim P_BB_P13A As String
-        Dim P_BB_P14A As String
-        Dim P_BB_P15A As String
-        Dim P_BB_P16A As String
-        Dim P_BB_P17A As String
-        Dim P_BB_P18A As String
-        Dim P_BB_P19A As String
-        Dim P_BB_P20 As String
-        Dim P_BB_P21 As String
-        Dim P_BB_P22 As String
-        Dim P_BB_P23 As String
-        Dim P_BB_P24 As String
-        P_BB_P3A = Par1
-        P_BB_P4A = Par2
-        P_BB_P5A = Par3
-        P_BB_P6A = Par4
-        P_BB_P7 = Par5
-        P_BB_P8 = Par6
-        P_BB_P9 = Par7
-        P_BB_P10A = Par8
-        P_BB_P11A = Par9
-        P_BB_P12A = Par10
-        P_BB_P13A = Par11
-        P_BB_P14A = Par12
-        P_BB_P15A = Par13
-        P_BB_P16A = Par14
-        P_BB_P17A = Par15
-        P_BB_P18A = Par16
-        P_BB_P19A = Par17
-        P_BB_P20 = Par18
-        P_BB_P21 = Par19
-        P_BB_P22 = Par20
+        Dim bajt1 As String = "EB"
+        Dim bajt2 As String = "BB"
+        Dim bajt3 As String = "52"
+        Dim bajt4 As String
+        Dim bajt5 As String
+        Dim bajt6 As String
+        Dim bajt7 As String
+        Dim bajt8 As String
+        Dim bajt9 As String
+        Dim bajt10 As String
+        Dim bajt11 As String
+        Dim bajt12 As String
+        Dim bajt13 As String
+        Dim bajt14 As String
+        Dim bajt15 As String
+        Dim bajt16 As String
+        Dim bajt17 As String
+        Dim bajt18 As String
+        Dim bajt19 As String
+        Dim bajt20 As String
+        Dim bajt21 As String
+        Dim bajt22 As String
+        Dim bajt23 As String
+        Dim bajt24 As String
+        Dim bajt25 As String
+        bajt4 = Par1
+        bajt5 = Par2
+        bajt6 = Par3
+        bajt7 = Par4
+        bajt8 = Par5
+        bajt9 = Par6
+        bajt10 = Par7
+        bajt11 = Par8
+        bajt12 = Par9
+        bajt13 = Par10
+        bajt14 = Par11
+        bajt15 = Par12
+        bajt16 = Par13
+        bajt17 = Par14
+        bajt18 = Par15
+        bajt19 = Par16
+        bajt20 = Par17
+        bajt21 = Par18
+        bajt22 = Par19
+        bajt23 = Par20
         ' The CRC is computed with both CRC bytes set to 00. The reply check below appends "0000"
         ' for the same reason.
-        P_BB_P23 = "00"
-        P_BB_P24 = "00"
+        bajt24 = "00"
+        bajt25 = "00"
         ' Each field must be the hex text of exactly one byte, because the CRC is computed over
         ' this concatenated text.
-        LiczbaCCITTdoPoliczenia = P_BB_Adres & P_BB_P1 & P_BB_P2 & P_BB_P3A & P_BB_P4A & P_BB_P5A & P_BB_P6A & P_BB_P7 & P_BB_P8 & P_BB_P9 & P_BB_P10A & P_BB_P11A & P_BB_P12A & P_BB_P13A & P_BB_P14A & P_BB_P15A & P_BB_P16A & P_BB_P17A & P_BB_P18A & P_BB_P19A & P_BB_P20 & P_BB_P21 & P_BB_P22 & P_BB_P23 & P_BB_P24
+        LiczbaCCITTdoPoliczenia = bajt1 & bajt2 & bajt3 & bajt4 & bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajt10 & bajt11 & bajt12 & bajt13 & bajt14 & bajt15 & bajt16 & bajt17 & bajt18 & bajt19 & bajt20 & bajt21 & bajt22 & bajt23 & bajt24 & bajt25
         Call LICZENIE_CCITT_ZALVANIX()
-        P_BB_P23 = Dec_Hex(CRC_H)
-        P_BB_P24 = Dec_Hex(CRC_L)
+        bajt24 = Dec_Hex(CRC_H)
+        bajt25 = Dec_Hex(CRC_L)
         Me.Refresh()
         ' Values above 127 pass through the ANSI code page twice, once in Chr and once in
         ' Encoding.Default. The byte sent equals the field value only if both steps use the same
         ' code page.
-        RozkazDoNadania = Chr(Hex_Dec(P_BB_Adres)) & Chr(Hex_Dec(P_BB_P1)) & Chr(Hex_Dec(P_BB_P2)) & Chr(Hex_Dec(P_BB_P3A)) & Chr(Hex_Dec(P_BB_P4A)) & Chr(Hex_Dec(P_BB_P5A)) & Chr(Hex_Dec(P_BB_P6A)) & Chr(Hex_Dec(P_BB_P7)) & Chr(Hex_Dec(P_BB_P8)) & Chr(Hex_Dec(P_BB_P9)) & Chr(Hex_Dec(P_BB_P10A)) & Chr(Hex_Dec(P_BB_P11A)) & Chr(Hex_Dec(P_BB_P12A)) & Chr(Hex_Dec(P_BB_P13A)) & Chr(Hex_Dec(P_BB_P14A)) & Chr(Hex_Dec(P_BB_P15A)) & Chr(Hex_Dec(P_BB_P16A)) & Chr(Hex_Dec(P_BB_P17A)) & Chr(Hex_Dec(P_BB_P18A)) & Chr(Hex_Dec(P_BB_P19A)) & Chr(Hex_Dec(P_BB_P20)) & Chr(Hex_Dec(P_BB_P21)) & Chr(Hex_Dec(P_BB_P22)) & Chr(Hex_Dec(P_BB_P23)) & Chr(Hex_Dec(P_BB_P24))
+        RozkazDoNadania = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt2)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt4)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajt10)) & Chr(Hex_Dec(bajt11)) & Chr(Hex_Dec(bajt12)) & Chr(Hex_Dec(bajt13)) & Chr(Hex_Dec(bajt14)) & Chr(Hex_Dec(bajt15)) & Chr(Hex_Dec(bajt16)) & Chr(Hex_Dec(bajt17)) & Chr(Hex_Dec(bajt18)) & Chr(Hex_Dec(bajt19)) & Chr(Hex_Dec(bajt20)) & Chr(Hex_Dec(bajt21)) & Chr(Hex_Dec(bajt22)) & Chr(Hex_Dec(bajt23)) & Chr(Hex_Dec(bajt24)) & Chr(Hex_Dec(bajt25))
         Odbiorca = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
         ' The receiver thread starts before Send so that an early reply is not missed.
         ' IsBackground keeps it from holding the process open.

@@ -51,7 +51,7 @@ next_rekord:
 
             Dim EBch, BBch, Komendach, Ktorach, Adres_HHIch, Adres_HIch, Adres_LOch, Godziny, Minuty As String
 
-            Dim Hz As String : Dim Hz1 As String : Dim Hz2 As String : Dim Hz3 As String : Dim Hz4 As String : Dim Hz5 As String : Dim Hz6 As String : Dim Hz7 As String : Dim Hz8 As String : Dim Hz9 As String : Dim Hz10 As String : Dim Hz11 As String : Dim Hz12 As String : Dim Hz13 As String : Dim Hz14 As String : Dim Hz15 As String
+            Dim Dane1 As String : Dim Dane2 As String : Dim Dane3 As String : Dim Dane4 As String : Dim Dane5 As String : Dim Dane6 As String : Dim Dane7 As String : Dim Dane8 As String : Dim Dane9 As String : Dim Dane10 As String : Dim Dane11 As String : Dim Dane12 As String : Dim Dane13 As String : Dim Dane14 As String : Dim Licz_CRC_H As String : Dim Licz_CRC_L As String
 
 
             EBch = "EB"
@@ -64,35 +64,35 @@ next_rekord:
             Godziny = "00"
             Minuty = "00"
 
-            Hz = "00"
-            Hz1 = "00"
-            Hz2 = "00"
-            Hz3 = "00"
-            Hz4 = "00"
-            Hz5 = "00"
-            Hz6 = "00"
-            Hz7 = "00"
-            Hz8 = "00"
-            Hz9 = "00"
-            Hz10 = "00"
-            Hz11 = "00"
-            Hz12 = "00"
-            Hz13 = "00"
-            Hz14 = "00"
-            Hz15 = "00"
+            Dane1 = "00"
+            Dane2 = "00"
+            Dane3 = "00"
+            Dane4 = "00"
+            Dane5 = "00"
+            Dane6 = "00"
+            Dane7 = "00"
+            Dane8 = "00"
+            Dane9 = "00"
+            Dane10 = "00"
+            Dane11 = "00"
+            Dane12 = "00"
+            Dane13 = "00"
+            Dane14 = "00"
+            Licz_CRC_H = "00"
+            Licz_CRC_L = "00"
 
             ' The checksum covers all 25 request bytes with the last two still "00". Only then are
             ' they replaced by CRC_H and CRC_L. The reply is checked the same way below.
-            LiczbaCCITTdoPoliczenia = EBch & BBch & Komendach & Ktorach & Adres_HHIch & Adres_HIch & Adres_LOch & Godziny & Minuty & Hz & Hz1 & Hz2 & Hz3 & Hz4 & Hz5 & Hz6 & Hz7 & Hz8 & Hz9 & Hz10 & Hz11 & Hz12 & Hz13 & Hz14 & Hz15
+            LiczbaCCITTdoPoliczenia = EBch & BBch & Komendach & Ktorach & Adres_HHIch & Adres_HIch & Adres_LOch & Godziny & Minuty & Dane1 & Dane2 & Dane3 & Dane4 & Dane5 & Dane6 & Dane7 & Dane8 & Dane9 & Dane10 & Dane11 & Dane12 & Dane13 & Dane14 & Licz_CRC_H & Licz_CRC_L
             LICZENIE_CCITT_ZALVANIX()
 
-            Hz14 = Dec_Hex(CRC_H)
-            Hz15 = Dec_Hex(CRC_L)
+            Licz_CRC_H = Dec_Hex(CRC_H)
+            Licz_CRC_L = Dec_Hex(CRC_L)
             Refresh()
 
             ' Each hex pair becomes one character, so the frame is 25 bytes: EB BB 58, Ktora,
             ' three address bytes, hour, minute and sixteen filler or checksum bytes.
-            Ramka = Chr(Hex_Dec(EBch)) & Chr(Hex_Dec(BBch)) & Chr(Hex_Dec(Komendach)) & Chr(Hex_Dec(Ktorach)) & Chr(Hex_Dec(Adres_HHIch)) & Chr(Hex_Dec(Adres_HIch)) & Chr(Hex_Dec(Adres_LOch)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Hz)) & Chr(Hex_Dec(Hz1)) & Chr(Hex_Dec(Hz2)) & Chr(Hex_Dec(Hz3)) & Chr(Hex_Dec(Hz4)) & Chr(Hex_Dec(Hz5)) & Chr(Hex_Dec(Hz6)) & Chr(Hex_Dec(Hz7)) & Chr(Hex_Dec(Hz8)) & Chr(Hex_Dec(Hz9)) & Chr(Hex_Dec(Hz10)) & Chr(Hex_Dec(Hz11)) & Chr(Hex_Dec(Hz12)) & Chr(Hex_Dec(Hz13)) & Chr(Hex_Dec(Hz14)) & Chr(Hex_Dec(Hz15))
+            Ramka = Chr(Hex_Dec(EBch)) & Chr(Hex_Dec(BBch)) & Chr(Hex_Dec(Komendach)) & Chr(Hex_Dec(Ktorach)) & Chr(Hex_Dec(Adres_HHIch)) & Chr(Hex_Dec(Adres_HIch)) & Chr(Hex_Dec(Adres_LOch)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Dane13)) & Chr(Hex_Dec(Dane14)) & Chr(Hex_Dec(Licz_CRC_H)) & Chr(Hex_Dec(Licz_CRC_L))
 
 
             Dim addr As System.Net.IPEndPoint

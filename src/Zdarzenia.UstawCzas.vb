@@ -12,11 +12,11 @@ Partial Public Class Zdarzenia
         Dim Zegar As DateTime
         Dim Wyslij As Byte()
         Dim Strona_Serwer As IPEndPoint
-        Dim RozkazLAN, RozkazCCITT As String
+        Dim Adres, Ramka As String
         Dim Start_Ramki As String
-        Dim Komenda, Adres, Sekundy, Minuty, Godziny, Dzien_ty_Tygodnia, Dzien, Miesiac, Rok As String
-        Dim scc, scce, sccee, scceee, scceeee, scceeeee, scceeeeee, scceeeeeee As String
-        Dim uC, uCe, uCee, uCeee, uCeeee, uCeeeee As String
+        Dim Cel, Komenda, Sekundy, Minuty, Godziny, Dzien_ty_Tygodnia, Dzien, Miesiac, Rok As String
+        Dim Dane1, Dane2, Dane3, Dane4, Dane5, Dane6, Dane7, Dane8 As String
+        Dim Dane9, Dane10, Dane11, Dane12, Licz_CRC_H, Licz_CRC_L As String
         Dim Liczba_Prob As Integer = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
@@ -77,10 +77,10 @@ Partial Public Class Zdarzenia
             Zegar = Date.Now
 
             Start_Ramki = "EB"
-            Komenda = "BB"
-            Adres = "51"
+            Cel = "BB"
+            Komenda = "51"
 
-            RozkazLAN = Dec_Hex(Ktora)
+            Adres = Dec_Hex(Ktora)
 
             ' Mid(value + 100, 2, 2) zero-pads to two decimal digits, e.g. second 7 gives 107 and
             ' then "07".
@@ -94,44 +94,44 @@ Partial Public Class Zdarzenia
             Rok = Mid(Zegar.Year, 3, 2)
 
 
-            scc = "00"
-            scce = "00"
-            sccee = "00"
-            scceee = "00"
-            scceeee = "00"
-            scceeeee = "00"
-            scceeeeee = "00"
-            scceeeeeee = "00"
+            Dane1 = "00"
+            Dane2 = "00"
+            Dane3 = "00"
+            Dane4 = "00"
+            Dane5 = "00"
+            Dane6 = "00"
+            Dane7 = "00"
+            Dane8 = "00"
 
-            uC = "00"
-            uCe = "00"
-            uCee = "00"
-            uCeee = "00"
-            uCeeee = "00"
-            uCeeeee = "00"
+            Dane9 = "00"
+            Dane10 = "00"
+            Dane11 = "00"
+            Dane12 = "00"
+            Licz_CRC_H = "00"
+            Licz_CRC_L = "00"
 
             ' The checksum covers all 25 fields, with the last two still "00". The same rule is
             ' used when checking the reply, so keep both in step.
-            LiczbaCCITTdoPoliczenia = Start_Ramki & Komenda & Adres & RozkazLAN & Sekundy & Minuty & Godziny & _
-            Dzien_ty_Tygodnia & Dzien & Miesiac & Rok & scc & scce & sccee & scceee & scceeee & scceeeee & scceeeeee & _
-            scceeeeeee & uC & uCe & uCee & uCeee & uCeeee & uCeeeee
+            LiczbaCCITTdoPoliczenia = Start_Ramki & Cel & Komenda & Adres & Sekundy & Minuty & Godziny & _
+            Dzien_ty_Tygodnia & Dzien & Miesiac & Rok & Dane1 & Dane2 & Dane3 & Dane4 & Dane5 & Dane6 & Dane7 & _
+            Dane8 & Dane9 & Dane10 & Dane11 & Dane12 & Licz_CRC_H & Licz_CRC_L
 
             LICZENIE_CCITT_ZALVANIX()
 
             ' These must be filled only after the checksum is computed, because they were zero in
             ' the checksummed string.
-            uCeeee = Dec_Hex(CRC_H)
-            uCeeeee = Dec_Hex(CRC_L)
+            Licz_CRC_H = Dec_Hex(CRC_H)
+            Licz_CRC_L = Dec_Hex(CRC_L)
             Me.Refresh()
 
             ' Each two-character field becomes one character. Encoding.Default below is relied on
             ' to turn each back into one byte.
-            RozkazCCITT = Chr(Hex_Dec(Start_Ramki)) & Chr(Hex_Dec(Komenda)) & Chr(Hex_Dec(Adres)) & Chr(Hex_Dec(RozkazLAN)) & _
+            Ramka = Chr(Hex_Dec(Start_Ramki)) & Chr(Hex_Dec(Cel)) & Chr(Hex_Dec(Komenda)) & Chr(Hex_Dec(Adres)) & _
             Chr(Hex_Dec(Sekundy)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(Dzien_ty_Tygodnia)) & _
-            Chr(Hex_Dec(Dzien)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(scc)) & Chr(Hex_Dec(scce)) & Chr(Hex_Dec(sccee)) & _
-            Chr(Hex_Dec(scceee)) & Chr(Hex_Dec(scceeee)) & Chr(Hex_Dec(scceeeee)) & Chr(Hex_Dec(scceeeeee)) & Chr(Hex_Dec(scceeeeeee)) & _
-            Chr(Hex_Dec(uC)) & Chr(Hex_Dec(uCe)) & Chr(Hex_Dec(uCee)) & Chr(Hex_Dec(uCeee)) & Chr(Hex_Dec(uCeeee)) & _
-            Chr(Hex_Dec(uCeeeee))
+            Chr(Hex_Dec(Dzien)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & _
+            Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & _
+            Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Licz_CRC_H)) & _
+            Chr(Hex_Dec(Licz_CRC_L))
 
             ' Cleared before the receiver starts, so text from an earlier attempt is not read as
             ' this reply.
@@ -144,7 +144,7 @@ Partial Public Class Zdarzenia
             A_Watek.Start()
 
 
-            Wyslij = System.Text.Encoding.Default.GetBytes(RozkazCCITT)
+            Wyslij = System.Text.Encoding.Default.GetBytes(Ramka)
             Zmienne_publiczne.Client.Send(Wyslij, Wyslij.Length, Strona_Serwer)
 
 
