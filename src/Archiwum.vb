@@ -172,7 +172,7 @@ Public Class Archiwum
 
         zapytanie = zapytanie & " Order by Lp"
         Dim Licznik As Integer = 1
-        Dim Nr_karty, GS, Data, Czas, Linia, Programista As String
+        Dim Nr_karty, GS, Data, Czas, Linia, Zdarzenie As String
 
         Dim cnn As New ADODB.Connection
         cnn.Open(Zmienne_publiczne.string_bazy) 'wybor utworzonej bazy
@@ -198,12 +198,12 @@ Public Class Archiwum
             Else
                 ' Matches the full number or its first eight characters against both the current
                 ' and previous card columns. The first row by Lp supplies the name.
-                Dim Play As String = "SELECT * FROM zaloga WHERE [NumKarty] LIKE '" & _
+                Dim zapytanie_osoby As String = "SELECT * FROM zaloga WHERE [NumKarty] LIKE '" & _
                                 Replace(Nr_karty, "'", "''") & "' OR [PopKarta] LIKE '" & Replace(Nr_karty, "'", "''") & _
                                 "' OR [NumKarty] LIKE '" & Replace(Mid(Nr_karty, 1, 8), "'", "''") & "' OR [PopKarta] LIKE '" & _
                                 Replace(Mid(Nr_karty, 1, 8), "'", "''") & "' ORDER BY Lp"
                 Dim Rs As ADODB.Recordset = New ADODB.Recordset
-                Rs.Open(Play, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
+                Rs.Open(zapytanie_osoby, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' With no matching employee this read fails, Resume Next skips the assignment, and
                 ' the raw card number is shown instead.
                 Nr_karty = Rs.Fields("Nazwisko").Value & " " & Rs.Fields("Imie").Value
@@ -225,27 +225,27 @@ Public Class Archiwum
             Linia = ""
             Linia = rst.Fields("Linia").Value
             Linia = Zmienne_publiczne.Hex_Dec(Linia)
-            Programista = ""
-            Programista = rst.Fields("Zdarz").Value
+            Zdarzenie = ""
+            Zdarzenie = rst.Fields("Zdarz").Value
             ' Codes 1, 2, 3, 4 and 6 get a text label and lose their event text. Codes 5, 7 and 8
             ' stay as raw numbers.
             If Nr_karty = "00000001" Or Nr_karty = "00000001000000" Then
                 Nr_karty = "kontaktron"
-                Programista = ""
+                Zdarzenie = ""
             ElseIf Nr_karty = "00000002" Or Nr_karty = "00000002000000" Then
                 Nr_karty = "otwarte z komputera"
-                Programista = ""
+                Zdarzenie = ""
             ElseIf Nr_karty = "00000003" Or Nr_karty = "00000003000000" Then
                 Nr_karty = "otwarte przyciskiem"
-                Programista = ""
+                Zdarzenie = ""
             ElseIf Nr_karty = "00000004" Or Nr_karty = "00000004000000" Then
                 Nr_karty = "sabotaż"
-                Programista = ""
+                Zdarzenie = ""
             ElseIf Nr_karty = "00000006" Or Nr_karty = "00000006000000" Then
                 Nr_karty = "otwarte przyciskiem - wejście"
-                Programista = ""
+                Zdarzenie = ""
             End If
-            TabelaRaport.Rows.Add(Licznik, Nr_karty, Data, Czas, Linia, GS, Programista)
+            TabelaRaport.Rows.Add(Licznik, Nr_karty, Data, Czas, Linia, GS, Zdarzenie)
             Licznik = Licznik + 1
             rst.MoveNext()
         End While
@@ -392,7 +392,7 @@ Public Class Archiwum
     Private Sub Zestawienie_RCP()
         On Error Resume Next
         Dim cnn2 As ADODB.Connection
-        Dim Ktora As Date
+        Dim Dzien As Date
         Dim Data As String
         Dim Rs As ADODB.Recordset
         Dim zapytanie As String
@@ -424,13 +424,13 @@ Public Class Archiwum
         Rs = New ADODB.Recordset
         Rs.ActiveConnection = cnn2
         '******************************************************************************
-        Ktora = Od_dnia.Value
+        Dzien = Od_dnia.Value
         ' Walks one day at a time with both ends included, writing one sheet row per day even when
         ' a day has no events.
-        Do Until Ktora > Do_dnia.Value
+        Do Until Dzien > Do_dnia.Value
             ' Converting DayOfWeek to String yields its number, counting from Sunday as 0, which
             ' the branches below map to short day names.
-            Dzien_Tygodnia = Ktora.DayOfWeek
+            Dzien_Tygodnia = Dzien.DayOfWeek
             If Dzien_Tygodnia = "1" Then
                 Dzien_Tygodnia = "pn"
             ElseIf Dzien_Tygodnia = "2" Then
@@ -446,8 +446,8 @@ Public Class Archiwum
             ElseIf Dzien_Tygodnia = "0" Then
                 Dzien_Tygodnia = "nd"
             End If
-            Data = Ktora.Year & Mid(Ktora.Month + 100, 2, 2) & Mid(Ktora.Day + 100, 2, 2)
-            Ktora_Data = Ktora.Year & "-" & Mid(Ktora.Month + 100, 2, 2) & "-" & Mid(Ktora.Day + 100, 2, 2)
+            Data = Dzien.Year & Mid(Dzien.Month + 100, 2, 2) & Mid(Dzien.Day + 100, 2, 2)
+            Ktora_Data = Dzien.Year & "-" & Mid(Dzien.Month + 100, 2, 2) & "-" & Mid(Dzien.Day + 100, 2, 2)
             ' A prefix match on the card number, as in the search, so an eight-character card also
             ' finds the fourteen-character form stored from the controller. ORDER BY Lp makes the
             ' first and last rows the day's earliest and latest by Lp.
@@ -478,7 +478,7 @@ Public Class Archiwum
                 Rs2.Update()
             End If
             Rs.Close()
-            Ktora = Ktora.AddDays(1)
+            Dzien = Dzien.AddDays(1)
         Loop
         If Err.Number = 0 Then
             MsgBox("Dane zostały zapisane", vbInformation, "Zalvanix")

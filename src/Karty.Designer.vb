@@ -63,7 +63,7 @@ Partial Class Karty
         Me.Button3 = New System.Windows.Forms.Button
         Me.Lp = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Nazwisko = New System.Windows.Forms.DataGridViewTextBoxColumn
-        Me.Firmmm = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.Dzial = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Ważna = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.NumKarty = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Autonum = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -312,7 +312,7 @@ Partial Class Karty
         DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
         Me.TabelaZa.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
         Me.TabelaZa.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.TabelaZa.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Lp, Me.Nazwisko, Me.Firmmm, Me.Ważna, Me.NumKarty, Me.Autonum})
+        Me.TabelaZa.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Lp, Me.Nazwisko, Me.Dzial, Me.Ważna, Me.NumKarty, Me.Autonum})
         Me.TabelaZa.Location = New System.Drawing.Point(2, 61)
         Me.TabelaZa.Margin = New System.Windows.Forms.Padding(2, 3, 2, 3)
         Me.TabelaZa.MultiSelect = False
@@ -607,13 +607,13 @@ Partial Class Karty
         Me.Nazwisko.ReadOnly = True
         Me.Nazwisko.Width = 250
         '
-        'Firmmm
+        'Dzial
         '
-        Me.Firmmm.HeaderText = "Dział"
-        Me.Firmmm.MaxInputLength = 20
-        Me.Firmmm.Name = "Firmmm"
-        Me.Firmmm.ReadOnly = True
-        Me.Firmmm.Width = 160
+        Me.Dzial.HeaderText = "Dział"
+        Me.Dzial.MaxInputLength = 20
+        Me.Dzial.Name = "Dzial"
+        Me.Dzial.ReadOnly = True
+        Me.Dzial.Width = 160
         '
         'Ważna
         '

@@ -159,7 +159,7 @@ Partial Public Class Karty
 
         Hex_Dec = Dec_Wart
     End Function
-    Public Function Przekszatalcanie_w_liczbe(ByVal Znak As Object) As Object
+    Public Function Przeksztalcanie_w_liczbe(ByVal Znak As Object) As Object
         On Error Resume Next
         Dim STR_Popraw As String = ""
         Dim JedenZnak As String
@@ -173,7 +173,7 @@ Partial Public Class Karty
                 STR_Popraw = STR_Popraw & JedenZnak
             End If
         Next
-        Przekszatalcanie_w_liczbe = STR_Popraw
+        Przeksztalcanie_w_liczbe = STR_Popraw
     End Function
     Private Sub Receivedata()
         Try

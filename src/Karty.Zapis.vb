@@ -8,50 +8,50 @@ Partial Public Class Karty
         On Error Resume Next
         Karta = edycjaKarta.Text
 
-        Dim pomoc_szyfrowania As String
+        Dim Znak As String
         Dim polacz_REC As ADODB.Connection
         Dim IA As Integer
         Dim zmianna As String
         zmianna = Karta
         If Len(zmianna) = 8 Then
             For IA = 1 To 8
-                pomoc_szyfrowania = Mid(zmianna, IA, 1)
-                If pomoc_szyfrowania = "0" Or pomoc_szyfrowania = "1" Or pomoc_szyfrowania = "2" Or pomoc_szyfrowania = "3" Or pomoc_szyfrowania = "4" Or _
-                pomoc_szyfrowania = "5" Or pomoc_szyfrowania = "6" Or pomoc_szyfrowania = "7" Or pomoc_szyfrowania = "8" Or pomoc_szyfrowania = "9" Or _
-                pomoc_szyfrowania = "A" Or pomoc_szyfrowania = "B" Or pomoc_szyfrowania = "C" Or pomoc_szyfrowania = "D" Or pomoc_szyfrowania = "E" Or _
-                pomoc_szyfrowania = "F" Then
+                Znak = Mid(zmianna, IA, 1)
+                If Znak = "0" Or Znak = "1" Or Znak = "2" Or Znak = "3" Or Znak = "4" Or _
+                Znak = "5" Or Znak = "6" Or Znak = "7" Or Znak = "8" Or Znak = "9" Or _
+                Znak = "A" Or Znak = "B" Or Znak = "C" Or Znak = "D" Or Znak = "E" Or _
+                Znak = "F" Then
                     'nic się nie zmienia
-                ElseIf pomoc_szyfrowania = "a" Then
+                ElseIf Znak = "a" Then
                     If IA > 1 Then
                         Karta = Mid(zmianna, 1, IA - 1) + "A" + Mid(zmianna, IA + 1, 8 - IA)
                     Else
                         Karta = "A" + Mid(zmianna, IA + 1, 8 - IA)
                     End If
-                ElseIf pomoc_szyfrowania = "b" Then
+                ElseIf Znak = "b" Then
                     If IA > 1 Then
                         Karta = Mid(zmianna, 1, IA - 1) + "B" + Mid(zmianna, IA + 1, 8 - IA)
                     Else
                         Karta = "B" + Mid(zmianna, IA + 1, 8 - IA)
                     End If
-                ElseIf pomoc_szyfrowania = "c" Then
+                ElseIf Znak = "c" Then
                     If IA > 1 Then
                         Karta = Mid(zmianna, 1, IA - 1) + "C" + Mid(zmianna, IA + 1, 8 - IA)
                     Else
                         Karta = "C" + Mid(zmianna, IA + 1, 8 - IA)
                     End If
-                ElseIf pomoc_szyfrowania = "d" Then
+                ElseIf Znak = "d" Then
                     If IA > 1 Then
                         Karta = Mid(zmianna, 1, IA - 1) + "D" + Mid(zmianna, IA + 1, 8 - IA)
                     Else
                         Karta = "D" + Mid(zmianna, IA + 1, 8 - IA)
                     End If
-                ElseIf pomoc_szyfrowania = "e" Then
+                ElseIf Znak = "e" Then
                     If IA > 1 Then
                         Karta = Mid(zmianna, 1, IA - 1) + "E" + Mid(zmianna, IA + 1, 8 - IA)
                     Else
                         Karta = "E" + Mid(zmianna, IA + 1, 8 - IA)
                     End If
-                ElseIf pomoc_szyfrowania = "f" Then
+                ElseIf Znak = "f" Then
                     If IA > 1 Then
                         Karta = Mid(zmianna, 1, IA - 1) + "F" + Mid(zmianna, IA + 1, 8 - IA)
                     Else
@@ -67,43 +67,43 @@ Partial Public Class Karty
         Else
             If Len(zmianna) = 14 Then
                 For IA = 1 To 14
-                    pomoc_szyfrowania = Mid(zmianna, IA, 1)
-                    If pomoc_szyfrowania = "0" Or pomoc_szyfrowania = "1" Or pomoc_szyfrowania = "2" Or pomoc_szyfrowania = "3" Or pomoc_szyfrowania = "4" Or _
-                    pomoc_szyfrowania = "5" Or pomoc_szyfrowania = "6" Or pomoc_szyfrowania = "7" Or pomoc_szyfrowania = "8" Or pomoc_szyfrowania = "9" Or _
-                    pomoc_szyfrowania = "A" Or pomoc_szyfrowania = "B" Or pomoc_szyfrowania = "C" Or pomoc_szyfrowania = "D" Or pomoc_szyfrowania = "E" Or _
-                    pomoc_szyfrowania = "F" Then
+                    Znak = Mid(zmianna, IA, 1)
+                    If Znak = "0" Or Znak = "1" Or Znak = "2" Or Znak = "3" Or Znak = "4" Or _
+                    Znak = "5" Or Znak = "6" Or Znak = "7" Or Znak = "8" Or Znak = "9" Or _
+                    Znak = "A" Or Znak = "B" Or Znak = "C" Or Znak = "D" Or Znak = "E" Or _
+                    Znak = "F" Then
                         'nic się nie zmienia
-                    ElseIf pomoc_szyfrowania = "a" Then
+                    ElseIf Znak = "a" Then
                         If IA > 1 Then
                             Karta = Mid(zmianna, 1, IA - 1) + "A" + Mid(zmianna, IA + 1, 14 - IA)
                         Else
                             Karta = "A" + Mid(zmianna, IA + 1, 14 - IA)
                         End If
-                    ElseIf pomoc_szyfrowania = "b" Then
+                    ElseIf Znak = "b" Then
                         If IA > 1 Then
                             Karta = Mid(zmianna, 1, IA - 1) + "B" + Mid(zmianna, IA + 1, 14 - IA)
                         Else
                             Karta = "B" + Mid(zmianna, IA + 1, 14 - IA)
                         End If
-                    ElseIf pomoc_szyfrowania = "c" Then
+                    ElseIf Znak = "c" Then
                         If IA > 1 Then
                             Karta = Mid(zmianna, 1, IA - 1) + "C" + Mid(zmianna, IA + 1, 14 - IA)
                         Else
                             Karta = "C" + Mid(zmianna, IA + 1, 14 - IA)
                         End If
-                    ElseIf pomoc_szyfrowania = "d" Then
+                    ElseIf Znak = "d" Then
                         If IA > 1 Then
                             Karta = Mid(zmianna, 1, IA - 1) + "D" + Mid(zmianna, IA + 1, 14 - IA)
                         Else
                             Karta = "D" + Mid(zmianna, IA + 1, 14 - IA)
                         End If
-                    ElseIf pomoc_szyfrowania = "e" Then
+                    ElseIf Znak = "e" Then
                         If IA > 1 Then
                             Karta = Mid(zmianna, 1, IA - 1) + "E" + Mid(zmianna, IA + 1, 14 - IA)
                         Else
                             Karta = "E" + Mid(zmianna, IA + 1, 14 - IA)
                         End If
-                    ElseIf pomoc_szyfrowania = "f" Then
+                    ElseIf Znak = "f" Then
                         If IA > 1 Then
                             Karta = Mid(zmianna, 1, IA - 1) + "F" + Mid(zmianna, IA + 1, 14 - IA)
                         Else

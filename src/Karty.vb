@@ -86,7 +86,7 @@ Partial Public Class Karty
     Friend WithEvents Button3 As System.Windows.Forms.Button
     Friend WithEvents Lp As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Nazwisko As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents Firmmm As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Dzial As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Ważna As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents NumKarty As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Autonum As System.Windows.Forms.DataGridViewTextBoxColumn

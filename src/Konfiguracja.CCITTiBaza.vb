@@ -14,8 +14,8 @@ Partial Public Class Konfiguracja
     Private Sub LICZENIE_CCITT()
         On Error Resume Next
 
-        Dim l As Int16
-        Dim O As Int16
+        Dim Index As Int16
+        Dim Bit As Int16
         Dim DlugoscK As Integer
         Dim CiagZnakow As String
 
@@ -112,15 +112,15 @@ Partial Public Class Konfiguracja
         CiagZnakow = CiagZnakow & "0000"
         DlugoscK = Len(CiagZnakow)
 
-        l = 1
+        Index = 1
         ' The string is read two hex characters at a time, one byte per pass.
-        Do While l <= DlugoscK
-            ZnakSz = Mid(CiagZnakow, l, 2)
+        Do While Index <= DlugoscK
+            ZnakSz = Mid(CiagZnakow, Index, 2)
             ' From here ZnakSz is compared and multiplied as a number. The string value is coerced
             ' on each use.
             ZnakSz = Hex_Dec(ZnakSz)
-            O = 8
-            Do While O > 0
+            Bit = 8
+            Do While Bit > 0
                 ' XOR with &H8810 before the shift, plus inverting the incoming data bit, gives
                 ' division by &H1021. The &H80 clears the bit being shifted out, &H0810 becomes
                 ' &H1020 after the shift, and the inverted bit supplies the final 1.
@@ -161,10 +161,10 @@ Partial Public Class Konfiguracja
                 End If
                 ' Data bits are shifted in most significant first, one per inner pass, 8 per byte.
                 ZnakSz = (ZnakSz * 2) Mod 256
-                O = O - 1
+                Bit = Bit - 1
             Loop
 
-            l = l + 2
+            Index = Index + 2
 
         Loop
     End Sub
@@ -182,15 +182,15 @@ Partial Public Class Konfiguracja
         CRC_L = 255
         CiagZnakow = CiagZnakow & "0000"
         DlugoscK = Len(CiagZnakow)
-        Dim l As Int16
-        Dim O As Int16
+        Dim Index As Int16
+        Dim Bit As Int16
         Dim ZnakSz As String
-        l = 1
-        Do While l <= DlugoscK
-            ZnakSz = Mid(CiagZnakow, l, 2)
+        Index = 1
+        Do While Index <= DlugoscK
+            ZnakSz = Mid(CiagZnakow, Index, 2)
             ZnakSz = Hex_Dec(ZnakSz)
-            O = 8
-            Do While O > 0
+            Bit = 8
+            Do While Bit > 0
                 If CRC_H > 127 Then
                     CRC_H = CRC_H Xor &H88
                     CRC_L = CRC_L Xor &H10
@@ -225,10 +225,10 @@ Partial Public Class Konfiguracja
                     End If
                 End If
                 ZnakSz = (ZnakSz * 2) Mod 256
-                O = O - 1
+                Bit = Bit - 1
             Loop
 
-            l = l + 2
+            Index = Index + 2
         Loop
     End Sub
 
@@ -241,8 +241,8 @@ Partial Public Class Konfiguracja
     Private Sub LICZENIE_CCITT_ZALVANIX()
         On Error Resume Next
 
-        Dim l As Int16
-        Dim O As Int16
+        Dim Index As Int16
+        Dim Bit As Int16
         Dim ZnakSz As String
 
         CRC_H = 255
@@ -252,12 +252,12 @@ Partial Public Class Konfiguracja
         DlugoscK = Len(LiczbaCCITTdoPoliczenia)
 
 
-        l = 1
-        Do While l <= DlugoscK
-            ZnakSz = Mid(LiczbaCCITTdoPoliczenia, l, 2)
+        Index = 1
+        Do While Index <= DlugoscK
+            ZnakSz = Mid(LiczbaCCITTdoPoliczenia, Index, 2)
             ZnakSz = Hex_Dec(ZnakSz)
-            O = 8
-            Do While O > 0
+            Bit = 8
+            Do While Bit > 0
                 If CRC_H > 127 Then
                     CRC_H = CRC_H Xor &H88
                     CRC_L = CRC_L Xor &H10
@@ -292,10 +292,10 @@ Partial Public Class Konfiguracja
                     End If
                 End If
                 ZnakSz = (ZnakSz * 2) Mod 256
-                O = O - 1
+                Bit = Bit - 1
             Loop
 
-            l = l + 2
+            Index = Index + 2
         Loop
     End Sub
 

@@ -147,28 +147,28 @@ Partial Class Konfiguracja
     ''' </summary>
     Function Hex_Dec(ByVal Znak)
         On Error Resume Next
-        Dim xxxx As String
-        Dim yyyy As String
+        Dim L1 As String
+        Dim L2 As String
         Hex_Dec = 0
         If Len(Znak) > 1 Then
-            xxxx = (Mid((Znak), 1, 1))
-            If xxxx = "A" Then
-                xxxx = 10
+            L1 = (Mid((Znak), 1, 1))
+            If L1 = "A" Then
+                L1 = 10
             Else
-                If xxxx = "B" Then
-                    xxxx = 11
+                If L1 = "B" Then
+                    L1 = 11
                 Else
-                    If xxxx = "C" Then
-                        xxxx = 12
+                    If L1 = "C" Then
+                        L1 = 12
                     Else
-                        If xxxx = "D" Then
-                            xxxx = 13
+                        If L1 = "D" Then
+                            L1 = 13
                         Else
-                            If xxxx = "E" Then
-                                xxxx = 14
+                            If L1 = "E" Then
+                                L1 = 14
                             Else
-                                If xxxx = "F" Then
-                                    xxxx = 15
+                                If L1 = "F" Then
+                                    L1 = 15
                                 End If
                             End If
                         End If
@@ -176,24 +176,24 @@ Partial Class Konfiguracja
                 End If
             End If
 
-            yyyy = (Mid((Znak), 2, 1))
-            If yyyy = "A" Then
-                yyyy = 10
+            L2 = (Mid((Znak), 2, 1))
+            If L2 = "A" Then
+                L2 = 10
             Else
-                If yyyy = "B" Then
-                    yyyy = 11
+                If L2 = "B" Then
+                    L2 = 11
                 Else
-                    If yyyy = "C" Then
-                        yyyy = 12
+                    If L2 = "C" Then
+                        L2 = 12
                     Else
-                        If yyyy = "D" Then
-                            yyyy = 13
+                        If L2 = "D" Then
+                            L2 = 13
                         Else
-                            If yyyy = "E" Then
-                                yyyy = 14
+                            If L2 = "E" Then
+                                L2 = 14
                             Else
-                                If yyyy = "F" Then
-                                    yyyy = 15
+                                If L2 = "F" Then
+                                    L2 = 15
                                 End If
                             End If
                         End If
@@ -201,34 +201,34 @@ Partial Class Konfiguracja
                 End If
             End If
 
-            Hex_Dec = CShort(CDbl(xxxx) * 16 + CDbl(yyyy))
+            Hex_Dec = CShort(CDbl(L1) * 16 + CDbl(L2))
         Else
             If Len(Znak) = 1 Then
-                yyyy = (Znak)
-                If yyyy = "A" Then
-                    yyyy = 10
+                L2 = (Znak)
+                If L2 = "A" Then
+                    L2 = 10
                 Else
-                    If yyyy = "B" Then
-                        yyyy = 11
+                    If L2 = "B" Then
+                        L2 = 11
                     Else
-                        If yyyy = "C" Then
-                            yyyy = 12
+                        If L2 = "C" Then
+                            L2 = 12
                         Else
-                            If yyyy = "D" Then
-                                yyyy = 13
+                            If L2 = "D" Then
+                                L2 = 13
                             Else
-                                If yyyy = "E" Then
-                                    yyyy = 14
+                                If L2 = "E" Then
+                                    L2 = 14
                                 Else
-                                    If yyyy = "F" Then
-                                        yyyy = 15
+                                    If L2 = "F" Then
+                                        L2 = 15
                                     End If
                                 End If
                             End If
                         End If
                     End If
                 End If
-                Hex_Dec = CShort(yyyy)
+                Hex_Dec = CShort(L2)
             ElseIf Len(Znak) = 0 Then
                 Hex_Dec = 0
             End If

@@ -296,27 +296,27 @@ Partial Public Class Konfiguracja
         End If
 
         ' This database update runs only when the controller confirmed the change.
-        Dim Porownanie_przycisk2 As String
+        Dim zapytanie As String
 
-        Porownanie_przycisk2 = "SELECT * FROM gate WHERE [Nazwa] LIKE 'centrala' "
+        zapytanie = "SELECT * FROM gate WHERE [Nazwa] LIKE 'centrala' "
         If Ktora >= 0 And Ktora <= 250 Then
             ' Only the row whose Num equals Ktora is updated; if no row matches, the field writes
             ' fail and the user is told the address was not saved.
-            Porownanie_przycisk2 = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
+            zapytanie = "SELECT * FROM gate WHERE [Num] LIKE '" & Ktora & "' "
         End If
 
         Err.Clear()
-        Dim connection345 As New ADODB.Connection
-        connection345.Open(string_bazy)
-        Dim recordset345 As New ADODB.Recordset
-        recordset345.ActiveConnection = connection345
-        recordset345.Open(Porownanie_przycisk2, connection345, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        recordset345.Fields("Transmisja").Value = "LAN"
-        recordset345.Fields("Adres").Value = KodIP.Text
-        recordset345.Update()
+        Dim cnn As New ADODB.Connection
+        cnn.Open(string_bazy)
+        Dim rst As New ADODB.Recordset
+        rst.ActiveConnection = cnn
+        rst.Open(zapytanie, cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        rst.Fields("Transmisja").Value = "LAN"
+        rst.Fields("Adres").Value = KodIP.Text
+        rst.Update()
         If Err.Number <> 0 Then MsgBox("Adres IP nie został zapisany w bazie", MsgBoxStyle.Critical, "Zalvanix")
-        recordset345.Close()
-        connection345.Close()
+        rst.Close()
+        cnn.Close()
         ' The ARP entry for the new address is removed before sending and again here;
         ' Process.Start returns without waiting for arp to finish.
         Process.Start("arp", "-d " & KodIP.Text)

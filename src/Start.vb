@@ -216,7 +216,7 @@ Public Class Start
         If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli gate - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo oo5
+                GoTo Blad_tabel
                 'False - nie znaleziono pliku tworzenie_baz.txt             
             End If
             '-----------------------------------tworzenie tabeli gate-------------------------------------------
@@ -315,8 +315,7 @@ Public Class Start
         End If
         ado_recordsetXX.Close()
         If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
-            Dim AddNew1_Info_XSQL As Object
-            AddNew1_Info_XSQL = "CREATE TABLE info" +
+            CmdStr = "CREATE TABLE info" +
                                                                 "(Lp int IDENTITY," +
                                                                 "RodzajOdczytu NVarChar(2) NULL," +
                                                                 "Odstepy NVarChar(10) NULL," +
@@ -329,7 +328,7 @@ Public Class Start
                                                                 "Opis_D NVarChar(50) NULL," +
                                                                 "Opis_E NVarChar(50) NULL," +
                                                                 "Opis_F NVarChar(50) NULL)"
-            Pole_ADO.Execute(AddNew1_Info_XSQL)
+            Pole_ADO.Execute(CmdStr)
             Sleep(100)
             ado_recordsetXX.Open("info", Pole_ADO, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
             ado_recordsetXX.AddNew()
@@ -436,7 +435,7 @@ Public Class Start
             'tabela zaloga
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli zaloga - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo oo5
+                GoTo Blad_tabel
                 'False - nie znaleziono pliku tworzenie_baz.txt             
             End If
             CmdStr = "CREATE TABLE zaloga " + _
@@ -505,7 +504,7 @@ Public Class Start
             'tabela raport
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli raport - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo oo5
+                GoTo Blad_tabel
                 'False - nie znaleziono pliku tworzenie_baz.txt             
             End If
             CmdStr = "CREATE TABLE raport " + _
@@ -549,7 +548,7 @@ Public Class Start
         If patrz_czy_ok = ObjectStateEnum.adStateClosed Then
             If Not My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
                 MsgBox("Brak tabeli foto - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt" & vbCrLf & "Jeżeli tabela istnieje proszę ją udostępnić dla tego użytkownika.", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo oo5
+                GoTo Blad_tabel
                 'False - nie znaleziono pliku tworzenie_baz.txt             
             End If
 
@@ -729,11 +728,11 @@ Public Class Start
         If My.Computer.FileSystem.FileExists(FolderPlikow + "\KD30\tworzenie_baz.txt") Then
             Kill(FolderPlikow + "\KD30\tworzenie_baz.txt")
         End If
-        GoTo oo3
-oo5:    Pole_ADO.Close()
+        GoTo Koniec_tabel
+Blad_tabel: Pole_ADO.Close()
         Pole_ADO = Nothing
         End
-oo3:    Pole_ADO.Close()
+Koniec_tabel: Pole_ADO.Close()
         Pole_ADO = Nothing
     End Sub
 

@@ -189,12 +189,12 @@ Zaczynamy_1:
 
         Dim ile_danych_czytam As Integer = 0
         FileOpen(5, FolderPlikow & "\tmp.txt", OpenMode.Input)
-ReadDataBackwards:     '''''''''''''''''''''''''''''''''' 
+Liczenie_rekordow:     '''''''''''''''''''''''''''''''''' 
         kolejny_rek = ""
         Input(5, kolejny_rek)
         If Len(kolejny_rek) > 10 Then
             ile_danych_czytam = ile_danych_czytam + 1
-            GoTo ReadDataBackwards
+            GoTo Liczenie_rekordow
         End If
         FileClose(5)
 
