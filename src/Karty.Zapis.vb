@@ -312,24 +312,24 @@ Partial Public Class Karty
         Parametr.Rows.Clear()
 
         Dim polacz_REC As ADODB.Connection
-        Dim Nr_karty_REC As ADODB.Recordset
+        Dim Bramy_REC As ADODB.Recordset
         Dim strWork As String
         strWork = "SELECT * FROM gate ORDER By Lp"
         polacz_REC = New ADODB.Connection
         polacz_REC.Open(string_bazy)
-        Nr_karty_REC = New ADODB.Recordset
-        Nr_karty_REC.ActiveConnection = polacz_REC
-        Nr_karty_REC.Open(strWork, polacz_REC, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        Do While Nr_karty_REC.State = ObjectStateEnum.adStateOpen AndAlso Not Nr_karty_REC.EOF
+        Bramy_REC = New ADODB.Recordset
+        Bramy_REC.ActiveConnection = polacz_REC
+        Bramy_REC.Open(strWork, polacz_REC, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        Do While Bramy_REC.State = ObjectStateEnum.adStateOpen AndAlso Not Bramy_REC.EOF
             'zapis jest
-            If Nr_karty_REC.Fields("Nazwa").Value = "bez centrali" Or Nr_karty_REC.Fields("Nazwa").Value = "centrala" Then GoTo Dalej
+            If Bramy_REC.Fields("Nazwa").Value = "bez centrali" Or Bramy_REC.Fields("Nazwa").Value = "centrala" Then GoTo Dalej
 
             'Wpisanie do tabeli
-            Parametr.Rows.Add(Nr_karty_REC.Fields("Num").Value, Nr_karty_REC.Fields("Nazwa").Value)
+            Parametr.Rows.Add(Bramy_REC.Fields("Num").Value, Bramy_REC.Fields("Nazwa").Value)
 Dalej:
-            Nr_karty_REC.MoveNext()
+            Bramy_REC.MoveNext()
         Loop
-        Nr_karty_REC.Close()
+        Bramy_REC.Close()
         polacz_REC.Close()
     End Sub
 

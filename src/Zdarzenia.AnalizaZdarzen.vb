@@ -212,7 +212,7 @@ Liczenie_rekordow:     ''''''''''''''''''''''''''''''''''
         cn.Open(string_bazy)
 
         FileOpen(6, FolderPlikow & "\tmp.txt", OpenMode.Input)
-        Dim zapytanie As ADODB.Recordset
+        Dim rs As ADODB.Recordset
 Analiza:     '''''''''''''''''''''''''''''
         Dim i As Integer
         Rekord_analizowany.Text = i
@@ -237,24 +237,24 @@ Analiza:     '''''''''''''''''''''''''''''
 
             End If
 
-            zapytanie = New ADODB.Recordset
-            zapytanie.ActiveConnection = cn 'przekazujemy strukturę obiektu cn do obiektu płaski plik
-            zapytanie.Open("raport", cn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
+            rs = New ADODB.Recordset
+            rs.ActiveConnection = cn 'przekazujemy strukturę obiektu cn do obiektu płaski plik
+            rs.Open("raport", cn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockOptimistic)
 
             If Nr = "E6" Then
-                zapytanie.AddNew()
-                zapytanie.Fields("Typ").Value = Typ
-                zapytanie.Fields("Linia").Value = Linia
-                zapytanie.Fields("NrKarty").Value = NrKarty
-                zapytanie.Fields("Data").Value = Data
-                zapytanie.Fields("Godzina").Value = Godzina
-                zapytanie.Fields("GS").Value = Gran
-                zapytanie.Fields("Zdarz").Value = NrZdarzenia
-                zapytanie.Fields("Uwagi").Value = "0"
-                zapytanie.Update()
+                rs.AddNew()
+                rs.Fields("Typ").Value = Typ
+                rs.Fields("Linia").Value = Linia
+                rs.Fields("NrKarty").Value = NrKarty
+                rs.Fields("Data").Value = Data
+                rs.Fields("Godzina").Value = Godzina
+                rs.Fields("GS").Value = Gran
+                rs.Fields("Zdarz").Value = NrZdarzenia
+                rs.Fields("Uwagi").Value = "0"
+                rs.Update()
             End If
-            zapytanie.Close()
-            zapytanie = Nothing
+            rs.Close()
+            rs = Nothing
             If Err.Number <> 0 Then Nie_zapisane = Nie_zapisane + 1 : Err.Clear()
 
             Tasma.Value = Tasma.Value + 1
