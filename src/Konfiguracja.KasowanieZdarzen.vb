@@ -14,7 +14,8 @@ Partial Public Class Konfiguracja
         ' Reset on every call; it becomes "tak" only when all five attempts fail.
         Blad_Odczytu_Danych = "nie"
         Dim WysyUDP() As Byte
-        ' Five attempts in all: the X = 0 test runs before the decrement, so X goes 4, 3, 2, 1, 0.
+        ' Five attempts in all: the Liczba_Prob = 0 test runs before the decrement, so Liczba_Prob
+        ' goes 4, 3, 2, 1, 0.
         Liczba_Prob = "4"
         ' The maximum is 4 because the bar advances once per failed attempt before the last.
         Tasma.Maximum = 4
@@ -194,7 +195,7 @@ Partial Public Class Konfiguracja
             If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then Exit Do
             If Liczba_Prob = 0 Then Blad_Odczytu_Danych = "tak" : Exit Do
             Liczba_Prob = Liczba_Prob - 1
-            ' Example: after the second failure X is 2, so the bar shows 4 - 2 = 2.
+            ' Example: after the second failure Liczba_Prob is 2, so the bar shows 4 - 2 = 2.
             Tasma.Value = Tasma.Maximum - Liczba_Prob
             Sleep(500)
 
